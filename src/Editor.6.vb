@@ -467,7 +467,7 @@ breakPoint:
         ' returns.
         testFlg = True
         prin.Print()
-        Dim prv As New Form2
+        Dim prv As New Form12
         ' Repainting before the modal preview opens keeps the editor window drawn behind it.
         Refresh()
         prv.ShowDialog(Me)

@@ -8,6 +8,8 @@ Partial Public Class Editor
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
+    ' HTML Help of Windows (hhctrl.ocx); there is none under Mono, where the call throws.
+    Private Declare Function HTMLHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer, ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Integer) As Integer
 
     ''' <summary>
     ''' The font is always rebuilt from ComboBox3, NumericUpDown1 and ComboBox4 together, so
@@ -612,16 +614,16 @@ Partial Public Class Editor
         ' Each COM object is released separately, from the worksheet up to the application. The
         ' workbook is closed without saving before its release, and Excel is asked to quit before
         ' the application object is released.
-        MRComObject(excelWs, False) '解放
-        MRComObject(excelShts, False) '解放
+        Form3.MRComObject(excelWs, False) '解放
+        Form3.MRComObject(excelShts, False) '解放
 
         excelBk.Close(False) '解放
-        MRComObject(excelBk, False) '解放
-        MRComObject(excelBks, False) '解放
+        Form3.MRComObject(excelBk, False) '解放
+        Form3.MRComObject(excelBks, False) '解放
 
         excelApp.Quit() '解放
 
-        MRComObject(excelApp, False) '解放
+        Form3.MRComObject(excelApp, False) '解放
 
         start = System.Environment.TickCount
         ' The loop polls every 500 ms for up to about 5 seconds. GetProcessesByName counts every

@@ -49,14 +49,14 @@ Partial Public Class Editor
                     For x As Integer = 0 To dtTable.Rows.Count - 1
                         ' Keeps the form responsive while a long sheet is read.
                         Application.DoEvents()
-                        If IsDBNull(dtTable(x)(0)) Then
+                        If IsDBNull(dtTable.Rows(x)(0)) Then
                             ReDim Preserve rectAngs(x - 1)
                             Exit For
                         End If
-                        rectAngs(x).ix = dtTable(x)(0) '一連番
+                        rectAngs(x).ix = dtTable.Rows(x)(0) '一連番
                         Try
                             Dim tStr As String
-                            tStr = dtTable(x)(1)   '種別
+                            tStr = dtTable.Rows(x)(1)   '種別
                             ' The first character is the kind and the rest is its count. For
                             ' example, "h3" sets hederCnt to 3 and af to "h". A non-numeric rest,
                             ' or a blank cell, throws and is caught below.
@@ -82,69 +82,69 @@ Partial Public Class Editor
                         End Try
                         ' These columns have no blank check, so an empty cell throws and aborts
                         ' the whole load.
-                        rectAngs(x).tp = dtTable(x)(2)   'top
-                        rectAngs(x).le = dtTable(x)(3)   'left
-                        rectAngs(x).wi = dtTable(x)(4)   'width
-                        rectAngs(x).he = dtTable(x)(5)   'height
-                        rectAngs(x).lw = dtTable(x)(6)   'linewidth
-                        rectAngs(x).lc = dtTable(x)(7)   'linecolor
-                        rectAngs(x).ra = dtTable(x)(8)   'raund
+                        rectAngs(x).tp = dtTable.Rows(x)(2)   'top
+                        rectAngs(x).le = dtTable.Rows(x)(3)   'left
+                        rectAngs(x).wi = dtTable.Rows(x)(4)   'width
+                        rectAngs(x).he = dtTable.Rows(x)(5)   'height
+                        rectAngs(x).lw = dtTable.Rows(x)(6)   'linewidth
+                        rectAngs(x).lc = dtTable.Rows(x)(7)   'linecolor
+                        rectAngs(x).ra = dtTable.Rows(x)(8)   'raund
                         Try
-                            rectAngs(x).lk = dtTable(x)(9)   'linekind
+                            rectAngs(x).lk = dtTable.Rows(x)(9)   'linekind
                         Catch ex As Exception
                             If x > 0 Then MessageBox.Show("線種情報を認識できません", nicName, MessageBoxButtons.OKCancel, MessageBoxIcon.None)
                         End Try
                         '----------------19
-                        If Not IsDBNull(dtTable(x)(10)) Then
-                            rectAngs(x).st = dtTable(x)(10)   'Str
+                        If Not IsDBNull(dtTable.Rows(x)(10)) Then
+                            rectAngs(x).st = dtTable.Rows(x)(10)   'Str
                         Else
                             rectAngs(x).st = ""
                         End If
-                        If Not IsDBNull(dtTable(x)(11)) Then
-                            rectAngs(x).fk = dtTable(x)(11)   'fontKind
+                        If Not IsDBNull(dtTable.Rows(x)(11)) Then
+                            rectAngs(x).fk = dtTable.Rows(x)(11)   'fontKind
                         Else
                             rectAngs(x).fk = ""
                         End If
-                        If Not IsDBNull(dtTable(x)(12)) Then
-                            rectAngs(x).fs = dtTable(x)(12)   'fontSize
+                        If Not IsDBNull(dtTable.Rows(x)(12)) Then
+                            rectAngs(x).fs = dtTable.Rows(x)(12)   'fontSize
                         Else
                             rectAngs(x).fs = 0
                         End If
-                        If Not IsDBNull(dtTable(x)(13)) Then
-                            rectAngs(x).fl = dtTable(x)(13)   'visual frame
+                        If Not IsDBNull(dtTable.Rows(x)(13)) Then
+                            rectAngs(x).fl = dtTable.Rows(x)(13)   'visual frame
                         Else
                             rectAngs(x).fl = ""
                         End If
-                        rectAngs(x).sc = dtTable(x)(14)   'StrColor
-                        rectAngs(x).fc = dtTable(x)(15)   'FontBold
-                        rectAngs(x).id = dtTable(x)(16)   'underLine
-                        rectAngs(x).iu = dtTable(x)(17)   'iu
-                        rectAngs(x).ic = dtTable(x)(18)   'ic
-                        rectAngs(x).vh = dtTable(x)(19)   'vh
-                        rectAngs(x).nl = dtTable(x)(20)   'nl
-                        rectAngs(x).zi = dtTable(x)(21)   'zi
-                        rectAngs(x).gl = dtTable(x)(22)   'gl
-                        rectAngs(x).ex = dtTable(x)(23)   'extend
-                        If Not IsDBNull(dtTable(x)(24)) Then
-                            rectAngs(x).gr = dtTable(x)(24)   'gradation
+                        rectAngs(x).sc = dtTable.Rows(x)(14)   'StrColor
+                        rectAngs(x).fc = dtTable.Rows(x)(15)   'FontBold
+                        rectAngs(x).id = dtTable.Rows(x)(16)   'underLine
+                        rectAngs(x).iu = dtTable.Rows(x)(17)   'iu
+                        rectAngs(x).ic = dtTable.Rows(x)(18)   'ic
+                        rectAngs(x).vh = dtTable.Rows(x)(19)   'vh
+                        rectAngs(x).nl = dtTable.Rows(x)(20)   'nl
+                        rectAngs(x).zi = dtTable.Rows(x)(21)   'zi
+                        rectAngs(x).gl = dtTable.Rows(x)(22)   'gl
+                        rectAngs(x).ex = dtTable.Rows(x)(23)   'extend
+                        If Not IsDBNull(dtTable.Rows(x)(24)) Then
+                            rectAngs(x).gr = dtTable.Rows(x)(24)   'gradation
                         Else
                             rectAngs(x).gr = ""
                         End If
-                        rectAngs(x).co = dtTable(x)(25)   'counter
-                        rectAngs(x).gc = dtTable(x)(26)   'gradationColor
-                        If Not IsDBNull(dtTable(x)(27)) Then
-                            rectAngs(x).cg = dtTable(x)(27) '------------出力用補助計算式　countergrp
+                        rectAngs(x).co = dtTable.Rows(x)(25)   'counter
+                        rectAngs(x).gc = dtTable.Rows(x)(26)   'gradationColor
+                        If Not IsDBNull(dtTable.Rows(x)(27)) Then
+                            rectAngs(x).cg = dtTable.Rows(x)(27) '------------出力用補助計算式　countergrp
                         Else
                             rectAngs(x).cg = 0
                         End If
-                        If Not IsDBNull(dtTable(x)(28)) Then
-                            rectAngs(x).ci = dtTable(x)(28) '------------first-list-count
+                        If Not IsDBNull(dtTable.Rows(x)(28)) Then
+                            rectAngs(x).ci = dtTable.Rows(x)(28) '------------first-list-count
                         Else
                             rectAngs(x).ci = 0 '------------first-list-count
                         End If
-                        rectAngs(x).rc = dtTable(x)(29)   'rcount
-                        If Not IsDBNull(dtTable(x)(30)) Then
-                            rectAngs(x).ft = dtTable(x)(30)   'nameCode
+                        rectAngs(x).rc = dtTable.Rows(x)(29)   'rcount
+                        If Not IsDBNull(dtTable.Rows(x)(30)) Then
+                            rectAngs(x).ft = dtTable.Rows(x)(30)   'nameCode
                         Else
                             rectAngs(x).ft = ""
                         End If
@@ -293,12 +293,12 @@ Partial Public Class Editor
             cnames.Add(FileDS.Columns.Item(x).ColumnName)
             ' Column types come from the row at index 2. Fewer than three rows throws, and a blank
             ' cell there records DBNull's type.
-            dtype.Add(FileDS(2)(x).GetType.ToString)
+            dtype.Add(FileDS.Rows(2)(x).GetType.ToString)
         Next
         For h = 0 To FileDS.Rows.Count - 1
             For g = 0 To FileDS.Columns.Count - 1
                 ' An empty cell adds only a separator, and adds nothing while zz is still empty.
-                If IsDBNull(FileDS(h)(g)) Then
+                If IsDBNull(FileDS.Rows(h)(g)) Then
                     If zz = "" Then
                         zz = zz & ""
                     Else
@@ -310,17 +310,17 @@ Partial Public Class Editor
                             'エクセルのダブルクォーテーションを取る
 
                             If zz = "" Then
-                                zz = zz & CStr(FileDS(h)(g))
+                                zz = zz & CStr(FileDS.Rows(h)(g))
                             Else
-                                zz = zz & "," & CStr(FileDS(h)(g))
+                                zz = zz & "," & CStr(FileDS.Rows(h)(g))
                             End If
 
                         Case Else
                             If zz = "" Then
                                 ' Values are wrapped in double quotes as they stand.
-                                zz += CChar("""") + FileDS(h)(g) + CChar("""")
+                                zz += CChar("""") + FileDS.Rows(h)(g) + CChar("""")
                             Else
-                                zz += ",""" + FileDS(h)(g) + CChar("""")
+                                zz += ",""" + FileDS.Rows(h)(g) + CChar("""")
                             End If
                     End Select
                 End If

@@ -7,10 +7,10 @@ Partial Public Class Editor
     Dim restCnt As Integer
     Dim currentPage As Integer
     Dim serialNum As Integer
-    Dim csvRow As ArrayList
+    Dim csvRow As New ArrayList
     Dim formDatum() As String
     Dim testFlg As Boolean
-    Dim fontNames As ArrayList
+    Dim fontNames As New ArrayList
     Dim getfontTiming As Boolean
 
     Dim printingText As String

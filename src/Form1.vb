@@ -1,336 +1,154 @@
-Imports System.IO
-Imports System.Text
-Imports System
-Imports System.Windows.Forms
-Imports System.Collections
-
-
-Partial Public Class Editor
-    Inherits System.Windows.Forms.Form
+''' <summary>
+''' The navigator. It runs the plan that Form2.makeDataset wrote to actionName, menu by menu, and
+''' plays the sounds of the control panel at their moments. Label1 shows the menu, Label2 the
+''' repetition, Label3 distance and cycle, Label4 the note, Label5 the seconds to the next start and
+''' Label6 the last cue. Without the registration it stops after 5 minutes.
+''' </summary>
+Public Class Form1
 
     ''' <summary>
-    ''' One box definition. The first 17 fields map in order to the columns of a loaded row.
+    ''' One moment of the session, in seconds from its start. wav is the sound to play, "" for none.
+    ''' menu is the row of メイン_テーブル whose repetition rep starts then, or -1.
     ''' </summary>
-    Private Structure rectInfo
-        Dim ix As Single
-        Dim tp As Single
-        Dim le As Single
-        Dim wi As Single
-        Dim he As Single
-        Dim lw As Single
-        Dim st As String
-        Dim fk As String
-        Dim fs As Single
-        Dim fl As String
-        Dim fc As Boolean
-        Dim vh As Boolean
-        Dim zi As Boolean
-        Dim gl As Short
-        Dim ex As Boolean
-        Dim gr As String
-        Dim co As Boolean
-        Dim af As String
-        Dim gc As Short
-        Dim lc As Short
-        Dim sc As Short
-        Dim ra As Single
-        Dim id As Boolean
-        Dim iu As Boolean
-        Dim ic As Boolean
-        Dim cg As Integer
-        Dim lk As String
-        Dim nl As Boolean
-        Dim ci As Integer
-        Dim rc As Boolean
-        Dim ft As String
+    Friend Structure naviEvent
+        Dim at As Single
+        Dim name As String
+        Dim wav As String
+        Dim menu As Integer
+        Dim rep As Integer
     End Structure
 
-    Public Structure excelInfo
-        Dim sc As Short
-        Dim ec As Short
-        Dim tr As Boolean
-        Dim co As String
-        Dim ts As String
-        Dim da As Boolean
-    End Structure
+    Friend Const trialSeconds As Single = 300
 
-    Public Structure dispSubstance
-        Dim wm As Single
-        Dim hm As Single
-        Dim ra As Single
-    End Structure
+    Private plan As DataSet
+    Private schedule As List(Of naviEvent)
+    Private nextEvent As Integer
+    Private ReadOnly watch As New Stopwatch
 
-    Public Structure graphicInfo
-        Dim wi As Short
-        Dim he As Short
-    End Structure
+    ''' <summary>
+    ''' Lays out the session. settings is the table of Form2.makemessTable: rows 0 to 7 hold the
+    ''' sounds with their timings, row 8 the time before the first menu, rows 9 and 10 the break
+    ''' between menus in minutes and seconds, row 11 the timing of the menu-start marker. Each cue
+    ''' comes its timing before its moment: rows 0 and 1 one minute and 30 seconds before a menu
+    ''' starts, 11, 3 and 2 before it starts, 4 before each later repetition, 5 and 6 before a menu
+    ''' ends that a break follows, 7 before the last menu ends. A cue that would come before the
+    ''' previous menu ends is left out. With limit above 0 the session stops at limit seconds.
+    ''' </summary>
+    Friend Shared Function makeSchedule(ByVal plan As DataSet, ByVal settings As DataTable, ByVal limit As Single) As List(Of naviEvent)
+        Dim list As New List(Of naviEvent)
+        Dim menus As DataTable = plan.Tables("メイン_テーブル")
+        Dim breakTime As Single = settings.Rows(9)("タイミング") * 60 + settings.Rows(10)("タイミング")
+        Dim start As Single = settings.Rows(8)("タイミング")
+        Dim menuStart, previousEnd As Single
 
-    Private rectAngs() As rectInfo
+        For m As Integer = 0 To menus.Rows.Count - 1
+            Dim cycle As Single = menus.Rows(m)("分") * 60 + menus.Rows(m)("秒")
+            For Each row As Integer In New Integer() {0, 1, 11, 3, 2}
+                addCue(list, settings, row, start - IIf(row = 0, 60, IIf(row = 1, 30, 0)), previousEnd)
+            Next
+            For rep As Integer = 1 To menus.Rows(m)("回数")
+                If rep > 1 Then addCue(list, settings, 4, start + (rep - 1) * cycle, start)
+                list.Add(New naviEvent With {.at = start + (rep - 1) * cycle, .name = "開始", .wav = "", .menu = m, .rep = rep})
+            Next
+            menuStart = start
+            previousEnd = start + menus.Rows(m)("回数") * cycle
+            If m < menus.Rows.Count - 1 Then
+                addCue(list, settings, 5, previousEnd, start)
+                addCue(list, settings, 6, previousEnd, start)
+            End If
+            start = previousEnd + breakTime
+        Next
+        addCue(list, settings, 7, previousEnd, menuStart)
+        list.Add(New naviEvent With {.at = previousEnd, .name = "終了", .wav = "", .menu = -1})
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        Dim otp As New ArrayList
-        otp.Add("エクセルfiles (*.csv)|*.csv")
-        otp.Add("エクセルfiles (*.xls)|*.xls")
-        otp.Add("すべてのfiles (*.*)|*.*")
-        Dim fname As String
-        fname = fileOperate("read", otp, "", "openexcel")
-
-        Dim bUnicode As New clsBinary
-        Dim allstr As String
-        Dim sr As StreamReader
-        Dim garr As ArrayList
-        Dim exten As String
-
-        If fname = "" Then Exit Sub
-        ' Every file is decoded as Shift_JIS, whatever its extension, before parsing.
-        sr = New StreamReader(fname, System.Text.Encoding.GetEncoding("shift_jis"))
-        allstr = sr.ReadToEnd()
-        sr.Close()
-        exten = Path.GetExtension(fname)
-        garr = CsvToArrayList1(allstr)
-        ' getCsv runs only for a ".csv" extension. The match is case-sensitive, so ".CSV" skips
-        ' it.
-        If exten = ".csv" Then
-            Call getCsv(fname, True)
+        ' OrderBy keeps the order of cues that fall on the same second, so the end comes last.
+        list = list.OrderBy(Function(cue) cue.at).ToList
+        If limit > 0 AndAlso previousEnd > limit Then
+            list.RemoveAll(Function(cue) cue.at >= limit)
+            list.Add(New naviEvent With {.at = limit, .name = "試用終了", .wav = "", .menu = -1})
         End If
-        Dim gcount As Integer = garr.Count - 1
-        ReDim rectAngs(gcount)
-        For ii As Integer = 0 To gcount
-            ' The first row whose first field is empty ends the list, and every row after it is
-            ' dropped. If that is row 0, the array is cut to zero elements.
-            If garr(ii)(0) = "" Then
-                ReDim Preserve rectAngs(ii - 1)
+        Return list
+    End Function
+
+    Private Shared Sub addCue(ByVal list As List(Of naviEvent), ByVal settings As DataTable, ByVal row As Integer, ByVal moment As Single, ByVal earliest As Single)
+        Dim at As Single = moment - settings.Rows(row)("タイミング")
+        If at < earliest Then Return
+        list.Add(New naviEvent With {.at = at, .name = settings.Rows(row)("名称"), .wav = settings.Rows(row)("メッセージ"), .menu = -1})
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim dataOp As New dataOperates
+        plan = dataOp.getXmldata(schemaPath1, actionName)
+        If plan Is Nothing Then Return
+
+        Dim limit As Single = 0
+        If GetSetting(regName, "editReg", "ID", "") <> regNo Then limit = trialSeconds
+        schedule = makeSchedule(plan, Form2.makemessTable, limit)
+        nextEvent = 0
+        watch.Start()
+        Timer1.Start()
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Dim elapsed As Single = watch.Elapsed.TotalSeconds
+        Do While nextEvent < schedule.Count AndAlso schedule(nextEvent).at <= elapsed
+            Dim cue As naviEvent = schedule(nextEvent)
+            nextEvent += 1
+            Label6.Text = cue.name
+            If cue.wav <> "" Then play(cue.wav)
+            If cue.menu >= 0 Then showMenu(cue)
+            If nextEvent = schedule.Count Then
+                Timer1.Stop()
+                Label1.Text = cue.name
+                Label5.Text = ""
+                If cue.name = "試用終了" Then
+                    MessageBox.Show("試用では5分までの動作になります", nicName, MessageBoxButtons.OK, MessageBoxIcon.None)
+                End If
+                Return
+            End If
+        Loop
+
+        ' The seconds left to the next repetition, or to the end.
+        For i As Integer = nextEvent To schedule.Count - 1
+            If schedule(i).menu >= 0 Or i = schedule.Count - 1 Then
+                Label5.Text = Math.Ceiling(schedule(i).at - elapsed).ToString
                 Exit For
             End If
-            ' Only CSV columns 0 to 16 are read, in this fixed order. The remaining rectInfo
-            ' fields (af, gc, lc, sc, ra, cg, lk, ci, ft and the rest) keep their default zero,
-            ' False or Nothing.
-            rectAngs(ii).ix = garr(ii)(0)
-            rectAngs(ii).tp = garr(ii)(1)
-            rectAngs(ii).le = garr(ii)(2)
-            rectAngs(ii).wi = garr(ii)(3)
-            rectAngs(ii).he = garr(ii)(4)
-            rectAngs(ii).lw = garr(ii)(5)
-            rectAngs(ii).st = garr(ii)(6)
-            rectAngs(ii).fk = garr(ii)(7)
-            rectAngs(ii).fs = garr(ii)(8)
-            rectAngs(ii).fl = garr(ii)(9)
-            rectAngs(ii).fc = garr(ii)(10)
-            rectAngs(ii).vh = garr(ii)(11)
-            rectAngs(ii).zi = garr(ii)(12)
-            rectAngs(ii).gl = garr(ii)(13)
-            rectAngs(ii).ex = garr(ii)(14)
-            rectAngs(ii).gr = garr(ii)(15)
-            rectAngs(ii).co = garr(ii)(16)
         Next
-        ' Redrawing happens only after the whole array is filled, and before getDatum and hiding
-        ' the form.
-        Call drawRectang()
-        Call getDatum()
-        Me.Hide()
     End Sub
 
-    Public Class clsxlsHand
-        ''' <summary>
-        ''' Release errors are swallowed, and the caller's variable is always set to Nothing through
-        ''' ByRef.
-        ''' </summary>
-        Public Sub MRComObject(ByRef objCom As Object)
-            Try
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(objCom)
-            Catch
-            Finally
-                objCom = Nothing
-            End Try
-        End Sub
-
-    End Class
-
-
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim csvData As New DataTable
-        Dim Key As DataColumn = Nothing
-        With csvData
-            .PrimaryKey = New DataColumn() {Key}
-        End With
-        Key = csvData.Columns.Add("A", Type.GetType("System.Single"))
-        csvData.Columns.Add("B", Type.GetType("System.String"))
-        csvData.Columns.Add("C", Type.GetType("System.Single"))
-        csvData.Columns.Add("D", Type.GetType("System.Single"))
-        csvData.Columns.Add("E", Type.GetType("System.Single"))
-        csvData.Columns.Add("F", Type.GetType("System.Single"))
-        csvData.Columns.Add("G", Type.GetType("System.Single"))
-        csvData.Columns.Add("H", Type.GetType("System.Int16"))
-        csvData.Columns.Add("I", Type.GetType("System.Single"))
-        csvData.Columns.Add("J", Type.GetType("System.String"))
-        csvData.Columns.Add("K", Type.GetType("System.String"))
-        csvData.Columns.Add("L", Type.GetType("System.String"))
-        csvData.Columns.Add("M", Type.GetType("System.Single"))
-        csvData.Columns.Add("N", Type.GetType("System.String"))
-        csvData.Columns.Add("O", Type.GetType("System.Int16"))
-        csvData.Columns.Add("P", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("Q", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("R", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("S", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("T", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("U", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("V", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("W", Type.GetType("System.Int16"))
-        csvData.Columns.Add("X", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("Y", Type.GetType("System.String"))
-        csvData.Columns.Add("Z", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("AA", Type.GetType("System.Int16"))
-        csvData.Columns.Add("AB", Type.GetType("System.Int32"))
-        csvData.Columns.Add("AC", Type.GetType("System.Int32"))
-
-        csvData.Columns.Add("AD", Type.GetType("System.Boolean"))
-        csvData.Columns.Add("AE", Type.GetType("System.String"))
-
-        Dim xlsData(rectAngs.Length - 1, 16) As String
-        For ii As Integer = 0 To rectAngs.Length - 1
-            Dim csvRow As DataRow = csvData.NewRow()
-            ' Lowercase names find the uppercase columns because DataTable column lookup ignores
-            ' case when there is no exact match.
-            csvRow.Item("a") = rectAngs(ii).ix
-            csvRow.Item("b") = rectAngs(ii).af
-            csvRow.Item("c") = rectAngs(ii).tp
-            csvRow.Item("d") = rectAngs(ii).le
-            csvRow.Item("e") = rectAngs(ii).wi
-            csvRow.Item("f") = rectAngs(ii).he
-            csvRow.Item("g") = rectAngs(ii).lw
-            csvRow.Item("h") = rectAngs(ii).lc
-            csvRow.Item("i") = rectAngs(ii).ra
-            If rectAngs(ii).lk Is Nothing Then rectAngs(ii).lk = ""
-            csvRow.Item("j") = rectAngs(ii).lk
-            csvRow.Item("k") = rectAngs(ii).st
-            csvRow.Item("l") = rectAngs(ii).fk
-            csvRow.Item("m") = rectAngs(ii).fs
-            csvRow.Item("n") = rectAngs(ii).fl
-            csvRow.Item("o") = rectAngs(ii).sc
-            csvRow.Item("p") = rectAngs(ii).fc.ToString
-            csvRow.Item("q") = rectAngs(ii).id.ToString
-            csvRow.Item("r") = rectAngs(ii).iu.ToString
-            csvRow.Item("s") = rectAngs(ii).ic.ToString
-            csvRow.Item("t") = rectAngs(ii).vh.ToString
-            csvRow.Item("u") = rectAngs(ii).nl.ToString
-            csvRow.Item("v") = rectAngs(ii).zi.ToString
-
-            csvRow.Item("w") = rectAngs(ii).gl.ToString
-            csvRow.Item("x") = rectAngs(ii).ex.ToString
-            csvRow.Item("y") = rectAngs(ii).gr
-            csvRow.Item("z") = rectAngs(ii).co.ToString
-
-            csvRow.Item("aa") = rectAngs(ii).gc.ToString
-
-            csvRow.Item("ab") = rectAngs(ii).cg
-            csvRow.Item("ac") = rectAngs(ii).ci
-            csvRow.Item("ad") = rectAngs(ii).ci
-            csvRow.Item("ae") = rectAngs(ii).ft
-            csvData.Rows.Add(csvRow)
+    Private Sub showMenu(ByVal cue As naviEvent)
+        Dim menu As DataRow = plan.Tables("メイン_テーブル").Rows(cue.menu)
+        Dim stroke As String = ""
+        For Each item As DataRow In plan.Tables("種目_テーブル").Rows
+            If item("ID") = menu("種目") Then stroke = item("泳法")
         Next
-        ' This resizes the buffer to rows by columns and discards the earlier 17-column sizing.
-        ' Sheet columns follow the order of the Columns.Add calls, because cells are copied by
-        ' index.
-        ReDim xlsData(csvData.Rows.Count - 1, csvData.Columns.Count - 1)
-        For jj As Integer = 0 To csvData.Rows.Count - 1
-            For kk As Integer = 0 To csvData.Columns.Count - 1
-                xlsData(jj, kk) = csvData.Rows(jj).Item(kk).ToString
-            Next
-        Next
-
-        Dim xlsApp As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.ApplicationClass()
-        Dim xlsBooks As Microsoft.Office.Interop.Excel.Workbook
-        xlsBooks = xlsApp.Workbooks.Add
-        Dim xSheet As Microsoft.Office.Interop.Excel.Worksheet
-        xSheet = xlsBooks.Worksheets.Item(1)
-        Dim xRange1 As Microsoft.Office.Interop.Excel.Range = Nothing
-        Dim xRange2 As Microsoft.Office.Interop.Excel.Range = Nothing
-        Dim xRange As Microsoft.Office.Interop.Excel.Range = Nothing
-        Try
-            ' 開始位置XY、長さ幅を指定する
-            Dim baseCol As Integer = 1  '開始位置　列
-            Dim baseRow As Integer = 1  '開始位置　行
-            ' 開始から貼付終了までの範囲指定を作成する
-            xRange1 = xSheet.Cells.Item(baseRow, baseCol)
-            ' The far corner is the start cell plus each upper bound. For example, 3 rows and 31
-            ' columns give upper bounds 2 and 30, so the range is A1:AE3.
-            xRange2 = xSheet.Cells.Item(baseRow + UBound(xlsData, 1), baseCol + UBound(xlsData, 2))
-            xRange = xSheet.Range(xRange1, xRange2)
-            ' 範囲を指定して、一気に入力する
-            xRange.Value = xlsData
-
-            ' Excel is made visible and never closed, so the user can review the new sheet.
-            xlsApp.Visible = True
-
-        Catch
-            ' The exception is rethrown after the Finally block has released the COM references.
-            Throw
-
-        Finally
-
-            ' References are released in reverse order of acquisition: ranges, then sheet, then
-            ' book, then application. Releasing only drops the wrappers, and the visible Excel
-            ' instance keeps running.
-            If Not xRange Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange)
-                xRange = Nothing
-            End If
-            If Not xRange1 Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange1)
-                xRange1 = Nothing
-            End If
-
-            If Not xRange2 Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange2)
-                xRange2 = Nothing
-            End If
-
-            If Not xSheet Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xSheet)
-                xSheet = Nothing
-            End If
-            If Not xlsBooks Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsBooks)
-                xlsBooks = Nothing
-            End If
-            If Not xlsApp Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
-                xlsApp = Nothing
-            End If
-
-            ' This collects wrappers that were never held in variables, such as the Workbooks,
-            ' Worksheets and Cells objects from chained calls.
-            System.GC.Collect()
-
-        End Try
-
+        Label1.Text = "メニュー " & (cue.menu + 1) & " / " & plan.Tables("メイン_テーブル").Rows.Count & "  " & stroke
+        Label2.Text = cue.rep & " / " & menu("回数") & " 回"
+        Label3.Text = menu("距離") & " m  サイクル " & menu("分") & ":" & CInt(menu("秒")).ToString("00")
+        Label4.Text = menu("備考").ToString
     End Sub
 
-    Private Sub GroupBox10_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    ''' <summary>
+    ''' Plays a WAV file on a thread of its own. A missing or unplayable file is skipped.
+    ''' </summary>
+    Private Sub play(ByVal wav As String)
+        If Not System.IO.File.Exists(wav) Then Return
+        Dim player As New System.Threading.Thread(
+            Sub()
+                Try
+                    Using sound As New System.Media.SoundPlayer(wav)
+                        sound.PlaySync()
+                    End Using
+                Catch ex As Exception
+                End Try
+            End Sub)
+        player.IsBackground = True
+        player.Start()
     End Sub
 
-    Private Sub RadioButton20_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton20.CheckedChanged
-
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Timer1.Stop()
+        watch.Stop()
     End Sub
-
-    Private Sub RadioButton18_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton18.CheckedChanged
-
-    End Sub
-End Class
-
-''' <summary>
-''' This namespace-level class is a separate type from the nested Editor.clsxlsHand. Inside Editor,
-''' the unqualified name resolves to the nested one.
-''' </summary>
-Public Class clsxlsHand
-    Public Sub MRComObject(ByRef objCom As Object)
-        Try
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(objCom)
-        Catch
-        Finally
-            objCom = Nothing
-        End Try
-    End Sub
-
 End Class

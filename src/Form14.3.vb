@@ -4,7 +4,7 @@ Partial Public Class Form14
     Inherits System.Windows.Forms.Form
     Private printingText As String
     Private printingPosition As Integer
-    Dim csvRow As ArrayList
+    Dim csvRow As New ArrayList
     ''' <summary>
     ''' Returns True unless box i has nl set and a line overruns limitWidth, so such a box prints
     ''' nothing more. It also returns True at once when writeFlg is False.

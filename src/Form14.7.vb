@@ -420,15 +420,15 @@ Partial Public Class Form14
 
         ' This needs at least one row in 個人_テーブル. A DBNull in any of these columns cannot be
         ' converted to Text.
-        Me.TextBox2.Text = datk(0).Item(1)
+        Me.TextBox2.Text = datk.Rows(0).Item(1)
 
-        Me.TextBox1.Text = datk(0).Item(2)
-        Me.TextBox7.Text = datk(0).Item(3)
-        Me.TextBox8.Text = datk(0).Item(4)
-        Me.TextBox3.Text = datk(0).Item(5)
-        Me.TextBox5.Text = datk(0).Item(6)
-        Me.TextBox6.Text = datk(0).Item(7)
-        Me.TextBox4.Text = datk(0).Item(8)
+        Me.TextBox1.Text = datk.Rows(0).Item(2)
+        Me.TextBox7.Text = datk.Rows(0).Item(3)
+        Me.TextBox8.Text = datk.Rows(0).Item(4)
+        Me.TextBox3.Text = datk.Rows(0).Item(5)
+        Me.TextBox5.Text = datk.Rows(0).Item(6)
+        Me.TextBox6.Text = datk.Rows(0).Item(7)
+        Me.TextBox4.Text = datk.Rows(0).Item(8)
 
 
         Dim dcx As DataTable

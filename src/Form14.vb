@@ -147,14 +147,14 @@ Partial Public Class Form14
         Return arrAllItems
 
     End Function
-    Private Sub Form14_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form14_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Stored under the formpos14 section, which the load handler reads back.
         SaveSetting(regName, "formpos14", "x", Left)
         SaveSetting(regName, "formpos14", "y", Top)
         SaveSetting(regName, "formpos14", "w", Width)
         SaveSetting(regName, "formpos14", "h", Height)
     End Sub
-    Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Without saved values the form opens at 100,100 with size 500 by 500.
         Top = GetSetting(regName, "formpos14", "y", 100)
         Left = GetSetting(regName, "formpos14", "x", 100)

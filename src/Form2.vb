@@ -228,7 +228,7 @@ Public Class Form2
     ''' a contract with writeReg. The third and fourth rows carry wav7/timming7 and wav8/timming8,
     ''' and rows five to eight carry wav3 to wav6.
     ''' </summary>
-    Private Function makemessTable() As DataTable
+    Friend Shared Function makemessTable() As DataTable
         Dim mes1 As String = GetSetting(regName, "file", "wav1", wav1Defolt)
         Dim mes2 As String = GetSetting(regName, "file", "wav2", wav2Defolt)
         Dim mes3 As String = GetSetting(regName, "file", "wav7", wav7Defolt)

@@ -214,11 +214,11 @@ Public Class Form3
         types = New ArrayList
         For i1 = 0 To dts.Columns.Count - 1
             cols.Add(dts.Columns(i1).ColumnName)
-            types.Add(dts(2)(i1).GetType().ToString())
+            types.Add(dts.Rows(2)(i1).GetType().ToString())
         Next
         For i1 = 0 To dts.Rows.Count - 1
             For i2 = 0 To dts.Columns.Count - 1
-                If IsDBNull(dts(i1)(i2)) Then
+                If IsDBNull(dts.Rows(i1)(i2)) Then
                     If rowstr = "" Then
                         rowstr += ""
                     Else
@@ -228,15 +228,15 @@ Public Class Form3
                     Select Case types(i2)
                         Case 9, 32, 64, 65, 66, 109, 132, 164, 165, 166
                             If rowstr = "" Then
-                                rowstr += CStr(dts(i1)(i2))
+                                rowstr += CStr(dts.Rows(i1)(i2))
                             Else
-                                rowstr += "," + CStr(dts(i1)(i2))
+                                rowstr += "," + CStr(dts.Rows(i1)(i2))
                             End If
                         Case Else
                             If rowstr = "" Then
-                                rowstr += Chr(34) + dts(i1)(i2) + Chr(34)
+                                rowstr += Chr(34) + dts.Rows(i1)(i2) + Chr(34)
                             Else
-                                rowstr += ",""" + dts(i1)(i2) + Chr(34)
+                                rowstr += ",""" + dts.Rows(i1)(i2) + Chr(34)
                             End If
                     End Select
                 End If

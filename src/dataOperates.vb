@@ -238,7 +238,7 @@ Public Class dataOperates
         ' Display text comes from column itemNum and the value from column intNum through CInt. A
         ' DBNull in intNum throws.
         For icnt As Integer = 0 To tableData.Rows.Count - 1
-            createDb.Rows.Add(tableData(icnt)(itemNum), CInt(tableData(icnt)(intNum)))
+            createDb.Rows.Add(tableData.Rows(icnt)(itemNum), CInt(tableData.Rows(icnt)(intNum)))
         Next
 
         Dim dtb1 As New DataGridViewComboBoxColumn
@@ -293,8 +293,8 @@ Public Class dataOperates
                 For iStr = 0 To tableData.Rows.Count - 1
                     ' An empty cell holds DBNull.Value, which passes this test. Only a Nothing
                     ' value ends the loop.
-                    If tableData(iStr)(intNum) IsNot Nothing Then
-                        .Items.Add(tableData(iStr)(itemNum))
+                    If tableData.Rows(iStr)(intNum) IsNot Nothing Then
+                        .Items.Add(tableData.Rows(iStr)(itemNum))
                     Else
                         Exit For
                     End If
@@ -323,7 +323,7 @@ Public Class dataOperates
         For iRow As Integer = 0 To localTable.Rows.Count - 1
 
             ' Every row needs a non-null "インデックス" column. Row 0 always keeps its value.
-            newNum = CInt(localTable(iRow)("インデックス"))
+            newNum = CInt(localTable.Rows(iRow)("インデックス"))
 
             ' With changeIdx = 3 and values 1,2,3,4,5, the result is 1,3,4,1,5. Rows before
             ' changeIdx go up by one, the row at changeIdx becomes 1, and later rows stay as they
@@ -338,7 +338,7 @@ Public Class dataOperates
             End If
 
             ' Rows changed here become Modified, so dataUpdate turns them into UPDATE statements.
-            localTable(iRow)("インデックス") = newNum
+            localTable.Rows(iRow)("インデックス") = newNum
         Next
 
         'ID一致の行更新

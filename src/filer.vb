@@ -299,6 +299,10 @@ Module filer
     ''' <summary>
     ''' Its signature matches both IndexFld methods, so either one can be passed to FolderName.
     ''' </summary>
+    Public Enum folderName
+        desktop = 3
+    End Enum
+
     Public Delegate Function FolderDelegate(ByVal c As Integer) As String
 
     ''' <summary>
