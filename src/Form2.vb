@@ -911,8 +911,8 @@ Public Class Form2
         dSet.Tables.Add(dTbl3)
 
         Dim arList As New ArrayList
-        arList.Add("XMLファイル(*.xml)/xml|*.xml")
-        arList.Add("すべてのファイル(*.*)|*.*")
+        arList.Add("XMLファイル/xml")
+        arList.Add("すべてのファイル/*")
 
         Dim dataOp As New dataOperates
         Dim fName As String = Application.StartupPath & "\"
@@ -1063,7 +1063,9 @@ Public Class Form2
                     Handles DataGridView1.CellValidating
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
 
-        If e.RowIndex = dgv.NewRowIndex OrElse Not dgv.IsCurrentCellDirty Then
+        ' Mono never sets IsCurrentCellDirty, so the editing control tells whether the value changed.
+        If e.RowIndex = dgv.NewRowIndex OrElse dgv.EditingControl Is Nothing OrElse _
+            Not CType(dgv.EditingControl, IDataGridViewEditingControl).EditingControlValueChanged Then
             Return
         End If
 
@@ -1503,6 +1505,10 @@ Public Class Form2
     ''' </summary>
     Private Sub サークルマネージャについてCToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles サークルマネージャについてCToolStripMenuItem.Click
         System.Diagnostics.Process.Start("http://www.swim-circle.example/swim/swim.html")
+    End Sub
+
+    Private Sub 終了QToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了QToolStripMenuItem.Click
+        Me.Close()
     End Sub
 
     Private Sub 編集EToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 編集EToolStripMenuItem1.Click

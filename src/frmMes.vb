@@ -267,35 +267,35 @@ Public Class frmMes
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        Me.TextBox1.Text = ""
+        Me.TextBox1.Text = wav1Defolt
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        Me.TextBox2.Text = ""
+        Me.TextBox2.Text = wav2Defolt
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        Me.TextBox3.Text = ""
+        Me.TextBox3.Text = wav3Defolt
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        Me.TextBox4.Text = ""
+        Me.TextBox4.Text = wav4Defolt
     End Sub
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        Me.TextBox5.Text = ""
+        Me.TextBox5.Text = wav5Defolt
     End Sub
 
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
-        Me.TextBox6.Text = ""
+        Me.TextBox6.Text = wav6Defolt
     End Sub
 
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
-        Me.TextBox7.Text = ""
+        Me.TextBox7.Text = wav7Defolt
     End Sub
 
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
-        Me.TextBox8.Text = ""
+        Me.TextBox8.Text = wav8Defolt
     End Sub
 
     ''' <summary>

@@ -14,7 +14,8 @@ Module Privates
         Try
             Return type.GetMethod(name, all).Invoke(If(TypeOf target Is Type, Nothing, target), args)
         Catch ex As TargetInvocationException
-            Throw ex.InnerException
+            System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
         End Try
     End Function
 

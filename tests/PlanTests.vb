@@ -1,0 +1,111 @@
+Imports System.IO
+
+Public Class PlanTests
+
+    ''' <summary>Opens Form2 on a new plan of two menus and two strokes, as a user enters them.</summary>
+    Friend Shared Function NewPlan() As Form2
+        Dim main As New Form2
+        main.Show()
+        Using New Dialogs(DialogResult.No)
+            Run(main, "新規ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim menus As DataTable = main.DataGridView1.DataSource
+        menus.Rows.Add(1, 1, 2, 0, 30, 50, "キック")
+        menus.Rows.Add(2, 2, 1, 1, 0, 100, "")
+        Dim strokes As DataTable = main.DataGridView2.DataSource
+        strokes.Rows.Add(1, "1", "フリー", "自由形")
+        strokes.Rows.Add(2, "2", "バック", "背泳")
+        Return main
+    End Function
+
+    Friend Shared Function Saved(ByVal main As Form2) As String
+        Dim file As String = Path.Combine(Path.GetTempPath, "plan-" & Guid.NewGuid.ToString & ".xml")
+        Using dialogs As New Dialogs(file)
+            Run(main, "保存SToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(0, dialogs.Left)
+        End Using
+        Return file
+    End Function
+
+    Friend Shared Function Opened(ByVal file As String) As Form2
+        Dim main As New Form2
+        main.Show()
+        Using New Dialogs(file)
+            Run(main, "開くLToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Return main
+    End Function
+
+    Private Shared Function Rows(ByVal grid As DataGridView) As String()
+        Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(row) String.Join(",", row.ItemArray)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub SavedPlanOpensAgainWhole()
+        Dim main As Form2 = NewPlan()
+        SaveSetting(regName, "set", "timming9", "100")
+        Dim file As String = Saved(main)
+        SaveSetting(regName, "set", "timming9", "90")
+
+        Dim opened As Form2 = PlanTests.Opened(file)
+        Assert.Equal({"1,1,2,0,30,50,キック", "2,2,1,1,0,100,"}, Rows(opened.DataGridView1))
+        Assert.Equal({"1,1,フリー,自由形", "2,2,バック,背泳"}, Rows(opened.DataGridView2))
+        Assert.Equal("100", GetSetting(regName, "set", "timming9"))
+        main.Close()
+        opened.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavingDropsMenusWithoutStrokeAndStrokesWithoutName()
+        Dim main As Form2 = NewPlan()
+        CType(main.DataGridView1.DataSource, DataTable).Rows.Add(3, 0, 1, 1, 0, 100, "")
+        CType(main.DataGridView2.DataSource, DataTable).Rows.Add(3, "3", "", "")
+        Dim opened As Form2 = PlanTests.Opened(Saved(main))
+        Assert.Equal(2, opened.DataGridView1.Rows.Count - 1)
+        Assert.Equal(2, opened.DataGridView2.Rows.Count - 1)
+        main.Close()
+        opened.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StrokeListSavedIsImportedIntoANewPlan()
+        Dim main As Form2 = NewPlan()
+        Run(main, "ToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+        Dim imported As New Form2
+        imported.Show()
+        Using New Dialogs(DialogResult.Yes, Path.Combine(Application.StartupPath, "switch.xml"))
+            Run(imported, "新規ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal({"1,1,フリー,自由形", "2,2,バック,背泳"}, Rows(imported.DataGridView2))
+        Assert.Empty(Rows(imported.DataGridView1))
+        main.Close()
+        imported.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ValuesOutOfRangeAreRefusedWithTheirMessage()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
+        Dim grid As DataGridView = main.DataGridView1
+        For Each entry In {({"秒", "75", "秒数は59以下で入力ください"}), ({"分", "61", "分数は60以下で入力ください"}),
+                           ({"回数", "0", "回数は1～50以下で入力ください"}), ({"距離", "1001", "距離は25～1000mで入力ください"}),
+                           ({"秒", "45", Nothing})}
+            Using dialogs As New Dialogs(DialogResult.OK)
+                grid.CurrentCell = grid.Rows(0).Cells(entry(0))
+                grid.BeginEdit(True)
+                grid.EditingControl.Text = entry(1)
+                grid.NotifyCurrentCellDirty(True)
+                grid.CurrentCell = grid.Rows(1).Cells("備考")
+                If entry(2) Is Nothing Then
+                    Assert.Empty(dialogs.Seen)
+                    Assert.Equal("備考", grid.CurrentCell.OwningColumn.Name)
+                Else
+                    Assert.Equal({entry(2)}, dialogs.Seen)
+                    Assert.Equal(entry(0), grid.CurrentCell.OwningColumn.Name)
+                    grid.CancelEdit()
+                    grid.EndEdit()
+                End If
+            End Using
+        Next
+        main.Close()
+    End Sub
+End Class
