@@ -108,4 +108,56 @@ Public Class PlanTests
         Next
         main.Close()
     End Sub
+
+    <Fact>
+    Public Sub ControlPanelValuesAreStoredAndShownAgain()
+        Dim main As New Form2
+        Dim sound As String = Path.Combine(Application.StartupPath, "sound", "wav4.wav")
+        Using New Dialogs(New Action(Of Form)(Sub(window)
+                                                  Dim panel As frmMes = window
+                                                  panel.NumericUpDown1.Value = 12
+                                                  panel.NumericUpDown12.Value = 45
+                                                  panel.TextBox1.Text = sound
+                                                  panel.TextBox2.Text = "x.wav"
+                                                  Run(panel, "Button8_Click", Nothing, EventArgs.Empty)
+                                                  panel.Button17.PerformClick()
+                                              End Sub))
+            Run(main, "コントロールパネルCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim shown As frmMes = Nothing
+        Using New Dialogs(New Action(Of Form)(Sub(window)
+                                                  shown = window
+                                                  shown.Button18.PerformClick()
+                                              End Sub))
+            Run(main, "コントロールパネルCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal({12D, 45D}, {shown.NumericUpDown1.Value, shown.NumericUpDown12.Value})
+        Assert.Equal({sound, wav2Defolt}, {shown.TextBox1.Text, shown.TextBox2.Text})
+        Dim settings As DataTable = Form2.makemessTable
+        Assert.Equal({sound, "12"}, {settings.Rows(0)("メッセージ"), settings.Rows(0)("タイミング").ToString})
+        Assert.Equal("45", settings.Rows(10)("タイミング").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub VersionInformationShowsTheProgramsVersion()
+        Dim main As New Form2
+        Dim text As String = Nothing
+        Using New Dialogs(New Action(Of Form)(Sub(window)
+                                                  text = CType(window, frmRight).Label1.Text
+                                                  window.Close()
+                                              End Sub))
+            Run(main, "バージョン情報VToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Contains(GetType(Form2).Assembly.GetName.Version.ToString, text)
+    End Sub
+
+    <Fact>
+    Public Sub QuitClosesTheWindowAndKeepsItsPlace()
+        Dim main As New Form2
+        main.Show()
+        main.Left = 123
+        Run(main, "終了QToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Assert.True(main.IsDisposed)
+        Assert.Equal("123", GetSetting(regName, "formpos2", "x"))
+    End Sub
 End Class
