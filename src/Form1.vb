@@ -41,18 +41,21 @@ Public Class Form1
         Dim start As Single = settings.Rows(8)("タイミング")
         Dim menuStart, previousEnd As Single
 
-        For m As Integer = 0 To menus.Rows.Count - 1
-            Dim cycle As Single = menus.Rows(m)("分") * 60 + menus.Rows(m)("秒")
+        ' A menu without repetitions has nothing to run.
+        Dim running As List(Of DataRow) = menus.Rows.Cast(Of DataRow).Where(Function(row) row("回数") > 0).ToList
+        For Each menu As DataRow In running
+            Dim m As Integer = menus.Rows.IndexOf(menu)
+            Dim cycle As Single = menu("分") * 60 + menu("秒")
             For Each row As Integer In New Integer() {0, 1, 11, 3, 2}
                 addCue(list, settings, row, start - IIf(row = 0, 60, IIf(row = 1, 30, 0)), previousEnd)
             Next
-            For rep As Integer = 1 To menus.Rows(m)("回数")
+            For rep As Integer = 1 To menu("回数")
                 If rep > 1 Then addCue(list, settings, 4, start + (rep - 1) * cycle, start)
                 list.Add(New naviEvent With {.at = start + (rep - 1) * cycle, .name = "開始", .wav = "", .menu = m, .rep = rep})
             Next
             menuStart = start
-            previousEnd = start + menus.Rows(m)("回数") * cycle
-            If m < menus.Rows.Count - 1 Then
+            previousEnd = start + menu("回数") * cycle
+            If menu IsNot running.Last Then
                 addCue(list, settings, 5, previousEnd, start)
                 addCue(list, settings, 6, previousEnd, start)
             End If

@@ -867,6 +867,9 @@ Public Class Form2
         If mainTable Is Nothing Or itemTable Is Nothing Then Return
 
 
+        ' Under Mono a grid adds its pending new row to the table when the table changes.
+        DataGridView1.AllowUserToAddRows = False
+        DataGridView2.AllowUserToAddRows = False
         Dim i As Integer
         For i = 0 To mainTable.Rows.Count - 1
             ' Column 1 is 種目. New rows start with 0 there, so rows never given a stroke are
@@ -886,6 +889,8 @@ Public Class Form2
             End If
         Next
         itemTable.AcceptChanges()
+        DataGridView1.AllowUserToAddRows = True
+        DataGridView2.AllowUserToAddRows = True
 
         mainTable.TableName = "メイン_テーブル"
         itemTable.TableName = "種目_テーブル"

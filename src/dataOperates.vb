@@ -244,6 +244,7 @@ Public Class dataOperates
         Dim dtb1 As New DataGridViewComboBoxColumn
 
         With dtb1
+            .CellTemplate = New comboCell
             .DataPropertyName = columnName
             .DataSource = createDb
             .ValueMember = "Value"
@@ -713,4 +714,34 @@ Public Class dataOperates
 
     End Function
 
+End Class
+
+''' <summary>
+''' Mono's combo cell shows the stored value, stores the shown text and opens on the first item.
+''' This one maps the two through the column's list by DisplayMember and ValueMember and opens on
+''' the cell's value, as the framework's cell does.
+''' </summary>
+Friend Class comboCell
+    Inherits DataGridViewComboBoxCell
+
+    Private Function lookup(ByVal value As Object, ByVal fromMember As String, ByVal toMember As String) As Object
+        For Each item As DataRow In CType(CType(OwningColumn, DataGridViewComboBoxColumn).DataSource, DataTable).Rows
+            If item(fromMember).ToString = value.ToString Then Return item(toMember)
+        Next
+        Return value
+    End Function
+
+    Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As System.ComponentModel.TypeConverter, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
+        If value Is Nothing OrElse IsDBNull(value) Then Return ""
+        Return lookup(value, ValueMember, DisplayMember).ToString
+    End Function
+
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        CType(DataGridView.EditingControl, ComboBox).SelectedValue = GetValue(rowIndex)
+    End Sub
+
+    Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+        Return lookup(formattedValue, DisplayMember, ValueMember)
+    End Function
 End Class

@@ -231,9 +231,8 @@ Public Class frmMes
 
     Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
         saveSeting()
-        ' The instance is hidden rather than closed, so it is kept. Load does not run again, so
-        ' the controls keep what was last entered.
-        Me.Hide()
+        ' Closed rather than hidden: under Mono a hidden modal dialog leaves Form2 disabled.
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -338,14 +337,14 @@ Public Class frmMes
     End Sub
 
     ''' <summary>
-    ''' Hides the form without saving, unlike Button17.
+    ''' Closes the form without saving, unlike Button17.
     ''' </summary>
     Private Sub 閉じるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じるToolStripMenuItem.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub NumericUpDown10_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown10.ValueChanged

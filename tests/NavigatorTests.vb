@@ -67,11 +67,12 @@ Public Class NavigatorTests
     End Sub
 
     <Fact>
-    Public Sub ABreakTooShortForACueLeavesItOut()
-        Dim schedule = Form1.makeSchedule(Plan({1, 0, 30}, {1, 0, 30}), Settings(30), 0)
+    Public Sub ABreakTooShortForACueLeavesItOutAndAMenuWithoutRepetitionsIsSkipped()
+        Dim schedule = Form1.makeSchedule(Plan({1, 0, 30}, {1, 0, 30}, {0, 0, 0}), Settings(30), 0)
         Assert.Equal({"110 wav5セット間開始メッセージ", "118 wav6セット間開始カウントダウン", "120 メニュー開始マーカーのタイミング",
                       "140 wav3メニュー開始メッセージ", "148 wav2メニュー開始前カウントダウン", "150 1.1"},
                      Cues(schedule).Skip(6).Take(6))
+        Assert.Equal("180 終了", Cues(schedule).Last)
     End Sub
 
     <Fact>

@@ -61,8 +61,8 @@ Public Class PlanTests
         CType(main.DataGridView1.DataSource, DataTable).Rows.Add(3, 0, 1, 1, 0, 100, "")
         CType(main.DataGridView2.DataSource, DataTable).Rows.Add(3, "3", "", "")
         Dim opened As Form2 = PlanTests.Opened(Saved(main))
-        Assert.Equal(2, opened.DataGridView1.Rows.Count - 1)
-        Assert.Equal(2, opened.DataGridView2.Rows.Count - 1)
+        Assert.Equal(2, Rows(opened.DataGridView1).Length)
+        Assert.Equal(2, Rows(opened.DataGridView2).Length)
         main.Close()
         opened.Close()
     End Sub
@@ -159,5 +159,29 @@ Public Class PlanTests
         Run(main, "終了QToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         Assert.True(main.IsDisposed)
         Assert.Equal("123", GetSetting(regName, "formpos2", "x"))
+    End Sub
+
+    <Fact>
+    Public Sub StrokeDropDownShowsNamesAndStoresTheirIDs()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
+        Dim grid As DataGridView = main.DataGridView1
+        Assert.Equal({"フリー", "バック"}, {grid.Rows(0).Cells("種目").FormattedValue, grid.Rows(1).Cells("種目").FormattedValue})
+        grid.CurrentCell = grid.Rows(1).Cells("種目")
+        grid.BeginEdit(True)
+        Dim combo As ComboBox = grid.EditingControl
+        Assert.Equal("バック", combo.Text)
+        combo.Text = "フリー"
+        grid.EndEdit()
+        Assert.Equal(1, CType(grid.DataSource, DataTable).Rows(1)("種目"))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ANewRowGetsTheNextIDAndZeroDefaults()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
+        Dim added As DataRowView = CType(main.DataGridView1.DataSource, DataTable).DefaultView.AddNew()
+        added.EndEdit()
+        Assert.Equal({3, 0, 0, 0, 0, 0}, {added("ID"), added("種目"), added("回数"), added("分"), added("秒"), added("距離")})
+        main.Close()
     End Sub
 End Class
