@@ -1509,7 +1509,7 @@ Public Class Form2
     ''' Opens the help page in the default browser.
     ''' </summary>
     Private Sub サークルマネージャについてCToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles サークルマネージャについてCToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("http://www.swim-circle.example/swim/swim.html")
+        openPage("http://www.swim-circle.example/swim/swim.html")
     End Sub
 
     Private Sub 終了QToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了QToolStripMenuItem.Click

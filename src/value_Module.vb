@@ -43,4 +43,16 @@ Module value_Module
     Public tabelDatum(,) As Object
     Public tableRow As Integer
     Public prin As New System.Drawing.Printing.PrintDocument
+
+    ''' <summary>
+    ''' Opens a web page in the browser. Mono's shell execute opens no URL, so there it goes to
+    ''' xdg-open, as the desktop would.
+    ''' </summary>
+    Public Sub openPage(ByVal url As String)
+        Try
+            System.Diagnostics.Process.Start(url)
+        Catch ex As System.ComponentModel.Win32Exception
+            System.Diagnostics.Process.Start("xdg-open", url)
+        End Try
+    End Sub
 End Module

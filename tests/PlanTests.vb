@@ -184,4 +184,30 @@ Public Class PlanTests
         Assert.Equal({3, 0, 0, 0, 0, 0}, {added("ID"), added("種目"), added("回数"), added("分"), added("秒"), added("距離")})
         main.Close()
     End Sub
+
+    <Fact>
+    Public Sub ARowDraggedDownLandsAfterTheTargetRow()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
+        Assert.Equal(1, Run(main, "MoveDataValue", 0, 1, True))
+        Assert.Equal({"2,2,1,1,0,100,", "1,1,2,0,30,50,キック"}, Rows(main.DataGridView1))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensTheWebPageThroughTheBrowser()
+        Dim browser As String = Path.Combine(Path.GetTempPath, "browser-" & Guid.NewGuid.ToString)
+        Directory.CreateDirectory(browser)
+        File.WriteAllText(Path.Combine(browser, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & browser & "/url""" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(browser, "xdg-open")).WaitForExit()
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", browser & ":" & searchPath)
+        Run(New Form2, "サークルマネージャについてCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Environment.SetEnvironmentVariable("PATH", searchPath)
+        Dim url As String = Path.Combine(browser, "url")
+        For wait As Integer = 1 To 50
+            If File.Exists(url) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("http://www.swim-circle.example/swim/swim.html", File.ReadAllText(url).Trim)
+    End Sub
 End Class
