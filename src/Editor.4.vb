@@ -224,6 +224,7 @@ Partial Public Class Editor
 
         rectAngs(0).gr = TextBox15.Text
         rectAngs(0).co = False
+        rectAngs(0).af = "" : rectAngs(0).lk = "" : rectAngs(0).ft = ""
 
     End Sub
 End Class

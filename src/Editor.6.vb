@@ -125,7 +125,7 @@ Partial Public Class Editor
 
         stPath = System.Windows.Forms.Application.StartupPath & "\"
         Dim arry As New ArrayList
-        arry.Add("データfiles (*.dat)|*.dat")
+        arry.Add("データfiles/dat")
 
         ' The data is built before the file is chosen. If the dialog is cancelled, the empty name
         ' shows an error and nothing is written.
