@@ -94,11 +94,10 @@ Partial Public Class Editor
                     End If
                 End If
             Next
-        Else
-            If rectAngs.Length > 1 And (baseY + himg > rectAngs(0).he Or leftpos + wimg > rectAngs(0).wi) Then
-                MessageBox.Show("指定された用紙からあふれます", nicName)
-                Exit Sub
-            End If
+        End If
+        If baseY + himg > rectAngs(0).he Or leftpos + wimg > rectAngs(0).wi Then
+            MessageBox.Show("指定された用紙からあふれます", nicName)
+            Exit Sub
         End If
 
         ' The flag is cleared here, so the redraw below shows no area as selected.
