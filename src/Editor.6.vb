@@ -466,7 +466,9 @@ breakPoint:
         ' This is set before Print because PrintDocument.Print raises its page events before it
         ' returns.
         testFlg = True
+        AddHandler prin.PrintPage, AddressOf prin_PrintPage2
         prin.Print()
+        RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
         Dim prv As New Form12
         ' Repainting before the modal preview opens keeps the editor window drawn behind it.
         Refresh()

@@ -77,7 +77,7 @@ Partial Public Class Editor
         Dim now As Date = Date.Now
         Dim jpCalendar As New System.Globalization.JapaneseCalendar
         Dim era2() As String = {"明治", "大正", "昭和", _
-                                "平成"}
+                                "平成", "令和"}
         era = era2
 
         ' DateTime.ToString copies the braces, digits, spaces and kanji literally and only fills
@@ -143,7 +143,7 @@ Partial Public Class Editor
         '和暦の年＝jpCalendar.GetYear(now)
 
         'DBDATE .To_String("yyyy/MM/dd")
-        Dim c As Date = CDate("平成16年05月15日")
+        Dim c As Date = Date.Parse("平成16年05月15日", bb)
         Debug.WriteLine(c.ToString("yyyy/MM/dd"))
 
         ' These counters are reset before every preview because the print handlers read them, and
@@ -167,7 +167,12 @@ Partial Public Class Editor
             ' 0.5 shows the page at 50 percent.
             dlg.PrintPreviewControl.Zoom = 0.5
             dlg.Document = prin
+            ' Mono's preview leaves its own controller on the document: the printer's is put back.
+            Dim printer As PrintController = prin.PrintController
+            AddHandler prin.PrintPage, AddressOf prin_PrintPage2
             dlg.ShowDialog()
+            RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
+            prin.PrintController = printer
             dlg.Dispose()
             dlg.PrintPreviewControl.Dispose()
             dlg = Nothing
