@@ -280,24 +280,7 @@ Partial Public Class Editor
             Dim intBack As Short = 1
             For intBack2 As Short = 1 To rectAngs.Length - 1
                 If intBack2 <> currentIndex Then
-                    ' Only the fields assigned here move down to the lower slot. Any other field
-                    ' of rectInfo stays with the slot it was already in.
-                    rectAngs(intBack).ix = rectAngs(intBack2).ix
-                    rectAngs(intBack).tp = rectAngs(intBack2).tp
-                    rectAngs(intBack).le = rectAngs(intBack2).le
-                    rectAngs(intBack).wi = rectAngs(intBack2).wi
-                    rectAngs(intBack).he = rectAngs(intBack2).he
-                    rectAngs(intBack).lw = rectAngs(intBack2).lw
-                    rectAngs(intBack).st = rectAngs(intBack2).st
-                    rectAngs(intBack).fk = rectAngs(intBack2).fk
-                    rectAngs(intBack).fs = rectAngs(intBack2).fs
-                    rectAngs(intBack).fl = rectAngs(intBack2).fl
-                    rectAngs(intBack).vh = rectAngs(intBack2).vh
-                    rectAngs(intBack).gl = rectAngs(intBack2).gl
-                    rectAngs(intBack).zi = rectAngs(intBack2).zi
-                    rectAngs(intBack).ex = rectAngs(intBack2).ex
-                    rectAngs(intBack).gr = rectAngs(intBack2).gr
-                    rectAngs(intBack).co = rectAngs(intBack2).co
+                    rectAngs(intBack) = rectAngs(intBack2)
                     RadioButton12.Checked = rectAngs(intBack2).co
                     intBack += 1
                 End If
