@@ -533,10 +533,10 @@ Partial Public Class Editor
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Dim prop As New ArrayList
-        prop.Add("エクセルfiles (*.xls)|*.xls")
-        prop.Add("エクセルfiles (*.csv)|*.csv")
-        prop.Add("すべてのfiles (*.*)|*.*")
-        Dim fileName As String = fileOperate("write", prop, "", "saveexcel")
+        prop.Add("エクセルfiles/xls")
+        prop.Add("エクセルfiles/csv")
+        prop.Add("すべてのfiles/*")
+        Dim fileName As String = New dataOperates().saveFile(prop, "", "")
 
         ' An empty name means the save dialog was cancelled, so Excel is never started.
         If fileName = "" Then
@@ -596,6 +596,7 @@ Partial Public Class Editor
         ' With alerts off, SaveAs overwrites an existing file without prompting. Alerts are
         ' switched back on straight afterwards.
         excelApp.DisplayAlerts = False
+        excelWs.Range(excelWs.Cells(1, 1), excelWs.Cells(rectAngs.Length, 29)).Value = arrRec
         excelWs.SaveAs(fileNa)
         excelApp.DisplayAlerts = True
 

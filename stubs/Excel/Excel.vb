@@ -70,7 +70,7 @@ Public Class Worksheet
 
     Public ReadOnly Property Range(ByVal Cell1 As Object, ByVal Cell2 As Object) As Range
         Get
-            Return New Range(Me, Cell1.row, Cell1.column, Cell2.row2, Cell2.column2)
+            Return New Range(Me, CType(Cell1, Range).row, CType(Cell1, Range).column, CType(Cell2, Range).row2, CType(Cell2, Range).column2)
         End Get
     End Property
 
