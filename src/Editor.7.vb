@@ -396,7 +396,7 @@ Partial Public Class Editor
     End Sub
 
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         databaseRead()
 
     End Sub
@@ -405,14 +405,14 @@ Partial Public Class Editor
 
     End Sub
 
-    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim frm As New Form3
         Me.Refresh()
         frm.ShowDialog(Me)
 
     End Sub
 
-    Private Sub Button6_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim cd As New ColorDialog()
 
 
@@ -444,7 +444,7 @@ Partial Public Class Editor
 
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim fd As New FontDialog()
 
 
@@ -482,7 +482,7 @@ Partial Public Class Editor
         End If
     End Sub
 
-    Private Sub Button8_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Dim frm As New Form3
         Me.Refresh()
         frm.ShowDialog(Me)

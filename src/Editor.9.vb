@@ -147,7 +147,7 @@ Partial Public Class Editor
     End Class
 
 
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
         Dim csvData As New DataTable
         Dim Key As DataColumn = Nothing
         With csvData
@@ -272,29 +272,29 @@ Partial Public Class Editor
             ' book, then application. Releasing only drops the wrappers, and the visible Excel
             ' instance keeps running.
             If Not xRange Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange)
+                Form3.MRComObject(xRange)
                 xRange = Nothing
             End If
             If Not xRange1 Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange1)
+                Form3.MRComObject(xRange1)
                 xRange1 = Nothing
             End If
 
             If Not xRange2 Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xRange2)
+                Form3.MRComObject(xRange2)
                 xRange2 = Nothing
             End If
 
             If Not xSheet Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xSheet)
+                Form3.MRComObject(xSheet)
                 xSheet = Nothing
             End If
             If Not xlsBooks Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsBooks)
+                Form3.MRComObject(xlsBooks)
                 xlsBooks = Nothing
             End If
             If Not xlsApp Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
+                Form3.MRComObject(xlsApp)
                 xlsApp = Nothing
             End If
 

@@ -377,27 +377,27 @@ Public Class Form3
         Finally
             '後始末
             If writeRange IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(writeRange)
+                MRComObject(writeRange)
                 writeRange = Nothing
             End If
             If firstCell IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(firstCell)
+                MRComObject(firstCell)
                 firstCell = Nothing
             End If
             If lastCell IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(lastCell)
+                MRComObject(lastCell)
                 lastCell = Nothing
             End If
             If sheet IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
+                MRComObject(sheet)
                 sheet = Nothing
             End If
             If book IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(book)
+                MRComObject(book)
                 book = Nothing
             End If
             If objExcel IsNot Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcel)
+                MRComObject(objExcel)
                 objExcel = Nothing
             End If
 
