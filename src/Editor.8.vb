@@ -164,6 +164,7 @@ Partial Public Class Editor
         ' An empty name ends the handler without loading.
         If fname = "" Then Exit Sub
         Call xlsOpen(fname)
+        Call drawRectang()
     End Sub
     ''' <summary>
     ''' Overlapping matches are counted because the search restarts one character after each hit.
@@ -291,9 +292,7 @@ Partial Public Class Editor
         Dim dtype As New ArrayList
         For x = 0 To FileDS.Columns.Count - 1
             cnames.Add(FileDS.Columns.Item(x).ColumnName)
-            ' Column types come from the row at index 2. Fewer than three rows throws, and a blank
-            ' cell there records DBNull's type.
-            dtype.Add(FileDS.Rows(2)(x).GetType.ToString)
+            dtype.Add(FileDS.Columns.Item(x).DataType.ToString)
         Next
         For h = 0 To FileDS.Rows.Count - 1
             For g = 0 To FileDS.Columns.Count - 1
@@ -305,7 +304,7 @@ Partial Public Class Editor
                         zz = zz & ","
                     End If
                 Else
-                    Select Case dtype(g)
+                    Select Case dataOperates.dataNum_(dtype(g))
                         Case 9, 32, 64, 65, 66, 109, 132, 164, 165, 166
                             'エクセルのダブルクォーテーションを取る
 
