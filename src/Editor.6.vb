@@ -125,7 +125,7 @@ Partial Public Class Editor
 
         stPath = System.Windows.Forms.Application.StartupPath & "\"
         Dim arry As New ArrayList
-        arry.Add("データfiles (*.dat)|*.dat")
+        arry.Add("データfiles/dat")
 
         ' The data is built before the file is chosen. If the dialog is cancelled, the empty name
         ' shows an error and nothing is written.
@@ -466,7 +466,9 @@ breakPoint:
         ' This is set before Print because PrintDocument.Print raises its page events before it
         ' returns.
         testFlg = True
+        AddHandler prin.PrintPage, AddressOf prin_PrintPage2
         prin.Print()
+        RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
         Dim prv As New Form12
         ' Repainting before the modal preview opens keeps the editor window drawn behind it.
         Refresh()

@@ -77,7 +77,7 @@ Partial Public Class Editor
         Dim now As Date = Date.Now
         Dim jpCalendar As New System.Globalization.JapaneseCalendar
         Dim era2() As String = {"明治", "大正", "昭和", _
-                                "平成"}
+                                "平成", "令和"}
         era = era2
 
         ' DateTime.ToString copies the braces, digits, spaces and kanji literally and only fills
@@ -143,7 +143,7 @@ Partial Public Class Editor
         '和暦の年＝jpCalendar.GetYear(now)
 
         'DBDATE .To_String("yyyy/MM/dd")
-        Dim c As Date = CDate("平成16年05月15日")
+        Dim c As Date = Date.Parse("平成16年05月15日", bb)
         Debug.WriteLine(c.ToString("yyyy/MM/dd"))
 
         ' These counters are reset before every preview because the print handlers read them, and
@@ -167,7 +167,12 @@ Partial Public Class Editor
             ' 0.5 shows the page at 50 percent.
             dlg.PrintPreviewControl.Zoom = 0.5
             dlg.Document = prin
+            ' Mono's preview leaves its own controller on the document: the printer's is put back.
+            Dim printer As PrintController = prin.PrintController
+            AddHandler prin.PrintPage, AddressOf prin_PrintPage2
             dlg.ShowDialog()
+            RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
+            prin.PrintController = printer
             dlg.Dispose()
             dlg.PrintPreviewControl.Dispose()
             dlg = Nothing
@@ -275,24 +280,7 @@ Partial Public Class Editor
             Dim intBack As Short = 1
             For intBack2 As Short = 1 To rectAngs.Length - 1
                 If intBack2 <> currentIndex Then
-                    ' Only the fields assigned here move down to the lower slot. Any other field
-                    ' of rectInfo stays with the slot it was already in.
-                    rectAngs(intBack).ix = rectAngs(intBack2).ix
-                    rectAngs(intBack).tp = rectAngs(intBack2).tp
-                    rectAngs(intBack).le = rectAngs(intBack2).le
-                    rectAngs(intBack).wi = rectAngs(intBack2).wi
-                    rectAngs(intBack).he = rectAngs(intBack2).he
-                    rectAngs(intBack).lw = rectAngs(intBack2).lw
-                    rectAngs(intBack).st = rectAngs(intBack2).st
-                    rectAngs(intBack).fk = rectAngs(intBack2).fk
-                    rectAngs(intBack).fs = rectAngs(intBack2).fs
-                    rectAngs(intBack).fl = rectAngs(intBack2).fl
-                    rectAngs(intBack).vh = rectAngs(intBack2).vh
-                    rectAngs(intBack).gl = rectAngs(intBack2).gl
-                    rectAngs(intBack).zi = rectAngs(intBack2).zi
-                    rectAngs(intBack).ex = rectAngs(intBack2).ex
-                    rectAngs(intBack).gr = rectAngs(intBack2).gr
-                    rectAngs(intBack).co = rectAngs(intBack2).co
+                    rectAngs(intBack) = rectAngs(intBack2)
                     RadioButton12.Checked = rectAngs(intBack2).co
                     intBack += 1
                 End If
@@ -408,7 +396,7 @@ Partial Public Class Editor
     End Sub
 
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         databaseRead()
 
     End Sub
@@ -417,14 +405,14 @@ Partial Public Class Editor
 
     End Sub
 
-    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim frm As New Form3
         Me.Refresh()
         frm.ShowDialog(Me)
 
     End Sub
 
-    Private Sub Button6_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim cd As New ColorDialog()
 
 
@@ -456,7 +444,7 @@ Partial Public Class Editor
 
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim fd As New FontDialog()
 
 
@@ -494,7 +482,7 @@ Partial Public Class Editor
         End If
     End Sub
 
-    Private Sub Button8_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Dim frm As New Form3
         Me.Refresh()
         frm.ShowDialog(Me)
@@ -545,10 +533,10 @@ Partial Public Class Editor
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Dim prop As New ArrayList
-        prop.Add("エクセルfiles (*.xls)|*.xls")
-        prop.Add("エクセルfiles (*.csv)|*.csv")
-        prop.Add("すべてのfiles (*.*)|*.*")
-        Dim fileName As String = fileOperate("write", prop, "", "saveexcel")
+        prop.Add("エクセルfiles/xls")
+        prop.Add("エクセルfiles/csv")
+        prop.Add("すべてのfiles/*")
+        Dim fileName As String = New dataOperates().saveFile(prop, "", "")
 
         ' An empty name means the save dialog was cancelled, so Excel is never started.
         If fileName = "" Then
@@ -608,6 +596,7 @@ Partial Public Class Editor
         ' With alerts off, SaveAs overwrites an existing file without prompting. Alerts are
         ' switched back on straight afterwards.
         excelApp.DisplayAlerts = False
+        excelWs.Range(excelWs.Cells(1, 1), excelWs.Cells(rectAngs.Length, 29)).Value = arrRec
         excelWs.SaveAs(fileNa)
         excelApp.DisplayAlerts = True
 
