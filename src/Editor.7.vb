@@ -636,7 +636,8 @@ Partial Public Class Editor
             End If
         End If
 
-        Me.Hide()
+        ' Closed rather than hidden: under Mono a hidden modal dialog leaves Form2 disabled.
+        Me.Close()
 
     End Sub
 

@@ -123,11 +123,12 @@ Partial Public Class Editor
             rectAngs(ii).gr = garr(ii)(15)
             rectAngs(ii).co = garr(ii)(16)
         Next
-        ' Redrawing happens only after the whole array is filled, and before getDatum and hiding
+        ' Redrawing happens only after the whole array is filled, and before getDatum and closing
         ' the form.
         Call drawRectang()
         Call getDatum()
-        Me.Hide()
+        ' Closed rather than hidden: under Mono a hidden modal dialog leaves Form2 disabled.
+        Me.Close()
     End Sub
 
     Public Class clsxlsHand
