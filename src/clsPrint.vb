@@ -887,7 +887,7 @@ Public Class clsPrint
                 ' smaller font. Otherwise the last character is dropped and starts the next line.
                 ' A single character that is wider than the box gives empty lines until the bottom
                 ' limit is reached.
-                If e.Graphics.MeasureString(print1, printFont).Width > limitWidth Then
+                If textWidth(e.Graphics, print1, printFont) > limitWidth Then
                     If rectAngs(i).nl Then
                         retch = False
                         Return retch
@@ -900,7 +900,7 @@ Public Class clsPrint
                 End If
             Loop
             Dim norsize As Single = CSng(GetSetting(regName, "ajust", "h", 0))
-            Dim frontWid As Single = e.Graphics.MeasureString(print1, printFont).Width
+            Dim frontWid As Single = textWidth(e.Graphics, print1, printFont)
 
             Dim drawBrush As Brush = intIntobrush(rectAngs(i).sc)
 
@@ -919,7 +919,7 @@ Public Class clsPrint
                 x = startX + XoffSet
             End If
             If repeatEnd = 0 Then
-                e.Graphics.DrawString(print1, printFont, drawBrush, x, y)
+                drawText(e.Graphics, print1, printFont, drawBrush, x, y)
             End If
             If again = 0 Then
                 again = i
@@ -963,6 +963,22 @@ Public Class clsPrint
         End If
         Return retch
     End Function
+
+    ''' <summary>
+    ''' Mono's preview measures and draws text in pixels whatever the PageUnit, so text goes through
+    ''' pixels here: textWidth gives millimetres, and drawText takes x and y in millimetres.
+    ''' </summary>
+    Private Function textWidth(ByVal g As Graphics, ByVal text As String, ByVal printFont As Font) As Single
+        g.PageUnit = GraphicsUnit.Pixel
+        textWidth = g.MeasureString(text, printFont).Width * 25.4F / g.DpiX
+        g.PageUnit = GraphicsUnit.Millimeter
+    End Function
+
+    Private Sub drawText(ByVal g As Graphics, ByVal text As String, ByVal printFont As Font, ByVal brush As Brush, ByVal x As Single, ByVal y As Single)
+        g.PageUnit = GraphicsUnit.Pixel
+        g.DrawString(text, printFont, brush, x * g.DpiX / 25.4F, y * g.DpiY / 25.4F)
+        g.PageUnit = GraphicsUnit.Millimeter
+    End Sub
 
     ''' <summary>
     ''' Finds the entry with the same negative gc and a cg one higher. Example: an entry with gc -2
