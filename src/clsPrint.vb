@@ -176,6 +176,9 @@ Public Class clsPrint
             If toolstrip IsNot Nothing Then
                 toolstrip.Items("printToolStripButton").Visible = False
             End If
+            ' Mono's dialog holds a ToolBar instead, whose first button is Print.
+            Dim toolbar As ToolBar = TryCast(pp.Controls(0), ToolBar)
+            If toolbar IsNot Nothing Then toolbar.Buttons(0).Visible = False
         End If
 
         print_Preview2.Document = prin
