@@ -254,8 +254,8 @@ Partial Public Class Form14
 
     Private Sub TextBox8_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox8.TextChanged
         Try
-            If CInt(TextBox8.Text) > 12 Then
-                TextBox7.Text = "12"
+            If CInt(TextBox8.Text) > 31 Then
+                TextBox8.Text = "31"
             End If
         Catch ex As Exception
 
