@@ -31,9 +31,12 @@ Public Class PrintTests
     ''' </summary>
     Private Shared Function Preview(ByVal shown As List(Of String)) As Action(Of Form)
         Return Sub(window)
+                   ' Mono's preview makes its pages at its first paint, which may not have come yet.
+                   Dim control As Object = Field(window, "print_preview")
+                   Run(control, "GeneratePreview")
                    Dim handlers() As [Delegate] = CType(Field(prin, "PrintPage"), [Delegate]).GetInvocationList
                    shown.Add(String.Format("{0} pages, {1} counted, {2} handler, print {3}",
-                                           CType(Field(Field(window, "print_preview"), "page_infos"), Array).Length,
+                                           CType(Field(control, "page_infos"), Array).Length,
                                            Field(handlers(0).Target, "pageCnt"), handlers.Length,
                                            CType(window.Controls(0), ToolBar).Buttons(0).Visible))
                    window.DialogResult = DialogResult.Cancel
