@@ -176,10 +176,19 @@ Public Class clsPrint
             If toolstrip IsNot Nothing Then
                 toolstrip.Items("printToolStripButton").Visible = False
             End If
+            ' Mono's dialog holds a ToolBar instead, whose first button is Print.
+            Dim toolbar As ToolBar = TryCast(pp.Controls(0), ToolBar)
+            If toolbar IsNot Nothing Then toolbar.Buttons(0).Visible = False
         End If
 
+        ' Mono's preview keeps the print controller an earlier preview left on prin, and then shows
+        ' no page; without one it sets its own.
+        prin.PrintController = Nothing
         print_Preview2.Document = prin
         Dim resp As DialogResult = print_Preview2.ShowDialog()
+        ' The handler Printload added leaves with its preview; left on the shared prin, it would draw
+        ' every page of a later print again, from its own rows and pages.
+        RemoveHandler prin.PrintPage, AddressOf prin_PrintPage
         print_Preview2.Dispose()
         print_Preview2.PrintPreviewControl.Dispose()
         print_Preview2 = Nothing
@@ -887,7 +896,7 @@ Public Class clsPrint
                 ' smaller font. Otherwise the last character is dropped and starts the next line.
                 ' A single character that is wider than the box gives empty lines until the bottom
                 ' limit is reached.
-                If e.Graphics.MeasureString(print1, printFont).Width > limitWidth Then
+                If textWidth(e.Graphics, print1, printFont) > limitWidth Then
                     If rectAngs(i).nl Then
                         retch = False
                         Return retch
@@ -900,7 +909,7 @@ Public Class clsPrint
                 End If
             Loop
             Dim norsize As Single = CSng(GetSetting(regName, "ajust", "h", 0))
-            Dim frontWid As Single = e.Graphics.MeasureString(print1, printFont).Width
+            Dim frontWid As Single = textWidth(e.Graphics, print1, printFont)
 
             Dim drawBrush As Brush = intIntobrush(rectAngs(i).sc)
 
@@ -919,7 +928,7 @@ Public Class clsPrint
                 x = startX + XoffSet
             End If
             If repeatEnd = 0 Then
-                e.Graphics.DrawString(print1, printFont, drawBrush, x, y)
+                drawText(e.Graphics, print1, printFont, drawBrush, x, y)
             End If
             If again = 0 Then
                 again = i
@@ -963,6 +972,22 @@ Public Class clsPrint
         End If
         Return retch
     End Function
+
+    ''' <summary>
+    ''' Mono's preview measures and draws text in pixels whatever the PageUnit, so text goes through
+    ''' pixels here: textWidth gives millimetres, and drawText takes x and y in millimetres.
+    ''' </summary>
+    Private Function textWidth(ByVal g As Graphics, ByVal text As String, ByVal printFont As Font) As Single
+        g.PageUnit = GraphicsUnit.Pixel
+        textWidth = g.MeasureString(text, printFont).Width * 25.4F / g.DpiX
+        g.PageUnit = GraphicsUnit.Millimeter
+    End Function
+
+    Private Sub drawText(ByVal g As Graphics, ByVal text As String, ByVal printFont As Font, ByVal brush As Brush, ByVal x As Single, ByVal y As Single)
+        g.PageUnit = GraphicsUnit.Pixel
+        g.DrawString(text, printFont, brush, x * g.DpiX / 25.4F, y * g.DpiY / 25.4F)
+        g.PageUnit = GraphicsUnit.Millimeter
+    End Sub
 
     ''' <summary>
     ''' Finds the entry with the same negative gc and a cg one higher. Example: an entry with gc -2
