@@ -495,7 +495,7 @@ Partial Public Class Form14
 
     Private Sub ヘルプToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ヘルプToolStripMenuItem.Click
 
-        System.Diagnostics.Process.Start("http://www.swim-training.example/menu5.html")
+        openPage("http://www.swim-training.example/menu5.html")
 
     End Sub
 
