@@ -181,11 +181,11 @@ Public Class clsPrint
             If toolbar IsNot Nothing Then toolbar.Buttons(0).Visible = False
         End If
 
-        ' Mono's preview keeps the print controller an earlier preview left on prin, and then shows
-        ' no page; without one it sets its own.
-        prin.PrintController = Nothing
         print_Preview2.Document = prin
+        ' Mono's preview leaves its own controller on the document: the printer's is put back.
+        Dim printer As System.Drawing.Printing.PrintController = prin.PrintController
         Dim resp As DialogResult = print_Preview2.ShowDialog()
+        prin.PrintController = printer
         ' The handler Printload added leaves with its preview; left on the shared prin, it would draw
         ' every page of a later print again, from its own rows and pages.
         RemoveHandler prin.PrintPage, AddressOf prin_PrintPage

@@ -36,7 +36,7 @@ Public Class PlanTests
         Return main
     End Function
 
-    Private Shared Function Rows(ByVal grid As DataGridView) As String()
+    Friend Shared Function Rows(ByVal grid As DataGridView) As String()
         Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(row) String.Join(",", row.ItemArray)).ToArray
     End Function
 

@@ -119,8 +119,7 @@ Public Class PrintTests
         For Each box In fields
             Assert.Equal(box.Value, CType(Field(back, box.Key), TextBox).Text)
         Next
-        Dim rows = Function(form As Form14) CType(form.DataGridView1.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(row) String.Join(",", row.ItemArray)).ToArray
-        Assert.Equal(rows(sheet), rows(back))
+        Assert.Equal(PlanTests.Rows(sheet.DataGridView1), PlanTests.Rows(back.DataGridView1))
         back.Close()
         sheet.Dispose()
     End Sub
