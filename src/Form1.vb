@@ -46,8 +46,10 @@ Public Class Form1
         For Each menu As DataRow In running
             Dim m As Integer = menus.Rows.IndexOf(menu)
             Dim cycle As Single = menu("分") * 60 + menu("秒")
-            For Each row As Integer In New Integer() {0, 1, 11, 3, 2}
-                addCue(list, settings, row, start - IIf(row = 0, 60, IIf(row = 1, 30, 0)), previousEnd)
+            addCue(list, settings, 0, start - 60, previousEnd)
+            addCue(list, settings, 1, start - 30, previousEnd)
+            For Each row As Integer In New Integer() {11, 3, 2}
+                addCue(list, settings, row, start, previousEnd)
             Next
             For rep As Integer = 1 To menu("回数")
                 If rep > 1 Then addCue(list, settings, 4, start + (rep - 1) * cycle, start)
