@@ -180,7 +180,8 @@ Partial Public Class Editor
             PictureBox1.Image = Nothing
         End If
 
-        If rectAngs Is Nothing Then Exit Sub
+        ' A layout that loaded no areas leaves the sheet empty.
+        If rectAngs Is Nothing OrElse rectAngs.Length = 0 Then Exit Sub
         ' wm and hm are used as screen offsets and ra as the scale: a point at 15 with ra 2 and wm
         ' 10 is drawn at 10 + 15 * 2 = 40.
         dispRaito = calcGraphRaito(True, PictureBox1.Height, PictureBox1.Width, rectAngs(0).he, rectAngs(0).wi)

@@ -349,8 +349,6 @@ breakPoint:
         'データベースの読
         Dim Connection As OleDbConnection
         Dim columCount%, rowCount%
-        ' This needs rectAngs(0) to exist. The extension of its gr value selects the provider.
-        Dim stPath As String = System.IO.Path.GetExtension(rectAngs(0).gr)
         Dim CommandText As String
         Dim strConnection As String
         Dim Command As OleDbCommand
@@ -359,6 +357,8 @@ breakPoint:
         Dim Table As DataTable
         Dim row, column As Integer
         If strConnection Is Nothing Then Exit Sub
+        ' This needs rectAngs(0) to exist. The extension of its gr value selects the provider.
+        Dim stPath As String = System.IO.Path.GetExtension(rectAngs(0).gr)
 
         ' .mdb and .mde use Jet 4.0, and .accdb uses ACE 12.0. Any other extension leaves
         ' strConnection unset.

@@ -188,34 +188,44 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub CsvFileGivesTheAreas()
+    Public Sub CsvFileGivesTheAreasUpToTheFirstRowWithoutASerial()
         Dim file As String = TempName(".csv")
         IO.File.WriteAllLines(file, {"0,0,0,210,297,0,,,0,,False,False,False,0,False,,False",
                                      "1,10,10,50,20,0.5,水泳メニュー,DejaVu Sans,11,標準,False,False,False,0,False,-1,True",
-                                     "2,100,70,60,30,0.5,プル 100m,DejaVu Sans,11,標準,False,True,False,0,False,-1,True"}, sjis)
+                                     "2,100,70,60,30,0.5,""プル """"100m"""", 板"",DejaVu Sans,11,標準,False,True,False,0,False,-1,True"}, sjis)
         Dim editor As New Editor
         editor.Show()
         Using New Dialogs(file)
             editor.Button9.PerformClick()
         End Using
         Assert.Equal(3, Areas(editor).Length)
-        Assert.Equal("プル 100m", Areas(editor)(2).st)
+        Assert.Equal("プル ""100m"", 板", Areas(editor)(2).st)
         Assert.True(Areas(editor)(2).vh)
-        editor.Close()
+
+        IO.File.WriteAllLines(file, {",0,0,210,297", "1,10,10,50,20,0.5,水泳メニュー,DejaVu Sans,11,標準,False,False,False,0,False,-1,True"}, sjis)
+        editor = New Editor
+        editor.Show()
+        Using New Dialogs(file)
+            editor.Button9.PerformClick()
+        End Using
+        Assert.Empty(Areas(editor))
     End Sub
 
     <Fact>
     Public Sub ExcelSheetGivesTheAreas()
-        Dim editor As New Editor
-        editor.Show()
-        Using New Dialogs(Path.Combine(Application.StartupPath, "layout.xls"))
-            editor.Button10.PerformClick()
-        End Using
-        Assert.Equal(3, Areas(editor).Length)
-        Assert.Equal("キック 50m", Areas(editor)(2).st)
-        Assert.Equal("dash", Areas(editor)(2).lk)
-        Assert.NotNull(editor.PictureBox1.Image)
-        editor.Close()
+        ' The .xls is read without a header row, the .xlsx with one.
+        For Each file As String In {"layout.xls", "layout.xlsx"}
+            Dim editor As New Editor
+            editor.Show()
+            Using New Dialogs(Path.Combine(Application.StartupPath, file))
+                editor.Button10.PerformClick()
+            End Using
+            Assert.Equal(3, Areas(editor).Length)
+            Assert.Equal("キック 50m", Areas(editor)(2).st)
+            Assert.Equal("dash", Areas(editor)(2).lk)
+            Assert.NotNull(editor.PictureBox1.Image)
+            editor.Close()
+        Next
     End Sub
 
     <Fact>

@@ -97,6 +97,17 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub ExcelLayoutPreviewsWithItsRowCount()
+        tableRow = 1
+        ReDim tabelDatum(0, 0)
+        Dim shown As New List(Of String)
+        Using New Dialogs(DialogResult.OK, Preview(shown))
+            Call New clsPrint().Printload(Path.Combine(Application.StartupPath, "layout.xlsx"), False)
+        End Using
+        Assert.Equal({"1 pages, 1 counted, 1 handler, print False"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub SavedSheetReadsBackTheSameFields()
         Dim sheet As Form14 = SheetOf30()
         Dim fields As New Dictionary(Of String, String) From {{"TextBox1", "07"}, {"TextBox7", "4"}, {"TextBox8", "1"}, {"TextBox2", "朝練"},
