@@ -469,7 +469,7 @@ breakPoint:
         AddHandler prin.PrintPage, AddressOf prin_PrintPage2
         prin.Print()
         RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
-        Dim prv As New Form12
+        Dim prv As New Form12 With {.tuningName = regName}
         ' Repainting before the modal preview opens keeps the editor window drawn behind it.
         Refresh()
         prv.ShowDialog(Me)

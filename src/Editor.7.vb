@@ -8,8 +8,6 @@ Partial Public Class Editor
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
-    ' HTML Help of Windows (hhctrl.ocx); there is none under Mono, where the call throws.
-    Private Declare Function HTMLHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hwndCaller As Integer, ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Integer) As Integer
 
     ''' <summary>
     ''' The font is always rebuilt from ComboBox3, NumericUpDown1 and ComboBox4 together, so
@@ -169,6 +167,9 @@ Partial Public Class Editor
             dlg.Document = prin
             ' Mono's preview leaves its own controller on the document: the printer's is put back.
             Dim printer As PrintController = prin.PrintController
+            ' Mono's preview prints through a status-dialog controller it finds on the document,
+            ' and the printer dialog's OK leaves one there: a plain one makes it use its own.
+            prin.PrintController = New StandardPrintController
             AddHandler prin.PrintPage, AddressOf prin_PrintPage2
             dlg.ShowDialog()
             RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
@@ -204,8 +205,8 @@ Partial Public Class Editor
     End Sub
 
     Private Sub ToolBar1_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
-        ' The Case number is the button index minus one. The first toolbar button maps to -1 and
-        ' matches no case, and indexes 3 and 6 have no handler.
+        ' The Case number is the button index minus one. The separators map to -1, 3, 6 and 10
+        ' and match no case.
         Select Case ToolBar1.Buttons.IndexOf(e.Button) - 1
             Case 0
 
@@ -240,12 +241,10 @@ Partial Public Class Editor
                 End If
             Case 9
                 testPrint()
-            Case 10
+            Case 11
                 Dim hWnd As Integer = Me.Handle.ToInt32
                 Dim arrName As String = GetAppPath() & "\help_d.chm"
                 HTMLHelp(hWnd, arrName, 0, 0)
-
-            Case 11
 
 
         End Select

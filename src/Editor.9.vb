@@ -225,7 +225,7 @@ Partial Public Class Editor
 
             csvRow.Item("ab") = rectAngs(ii).cg
             csvRow.Item("ac") = rectAngs(ii).ci
-            csvRow.Item("ad") = rectAngs(ii).ci
+            csvRow.Item("ad") = rectAngs(ii).rc
             csvRow.Item("ae") = rectAngs(ii).ft
             csvData.Rows.Add(csvRow)
         Next

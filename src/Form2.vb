@@ -527,6 +527,8 @@ Public Class Form2
             dTbl1Copy = dTbl1.Clone
         End If
 
+        ' The 種目 combo of an earlier load is not generated from the table, so rebinding keeps it.
+        If DataGridView1.Columns.Contains("種目") Then DataGridView1.Columns.Remove("種目")
         DataGridView1.DataSource = dTbl1Copy
 
         Try
@@ -871,18 +873,18 @@ Public Class Form2
         DataGridView1.AllowUserToAddRows = False
         DataGridView2.AllowUserToAddRows = False
         Dim i As Integer
-        For i = 0 To mainTable.Rows.Count - 1
+        For i = mainTable.Rows.Count - 1 To 0 Step -1
             ' Column 1 is 種目. New rows start with 0 there, so rows never given a stroke are
             ' dropped from the saved file.
             If mainTable.Rows(i).Item(1) = 0 Then
-                ' Delete only marks the row, so the indexes of later rows do not shift during this
-                ' loop. AcceptChanges then removes the marked rows.
+                ' Delete removes a row added since the last save at once, so the loop runs from
+                ' the last row down. AcceptChanges then removes the rows it only marked.
                 mainTable.Rows(i).Delete()
             End If
         Next
         mainTable.AcceptChanges()
 
-        For i = 0 To itemTable.Rows.Count - 1
+        For i = itemTable.Rows.Count - 1 To 0 Step -1
             ' Column 2 is 泳法. Stroke rows without a name are dropped.
             If itemTable.Rows(i).Item(2) = "" Then
                 itemTable.Rows(i).Delete()

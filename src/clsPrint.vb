@@ -184,6 +184,9 @@ Public Class clsPrint
         print_Preview2.Document = prin
         ' Mono's preview leaves its own controller on the document: the printer's is put back.
         Dim printer As System.Drawing.Printing.PrintController = prin.PrintController
+        ' Mono's preview prints through a status-dialog controller it finds on the document, and
+        ' the printer dialog's OK leaves one there: a plain one makes it use its own.
+        prin.PrintController = New System.Drawing.Printing.StandardPrintController
         Dim resp As DialogResult = print_Preview2.ShowDialog()
         prin.PrintController = printer
         ' The handler Printload added leaves with its preview; left on the shared prin, it would draw

@@ -738,7 +738,9 @@ Friend Class comboCell
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
-        CType(DataGridView.EditingControl, ComboBox).SelectedValue = GetValue(rowIndex)
+        Dim value As Object = GetValue(rowIndex)
+        ' The new row has no value yet, and the combo refuses Nothing.
+        If value IsNot Nothing AndAlso Not IsDBNull(value) Then CType(DataGridView.EditingControl, ComboBox).SelectedValue = value
     End Sub
 
     Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object

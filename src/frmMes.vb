@@ -266,35 +266,35 @@ Public Class frmMes
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        Me.TextBox1.Text = wav1Defolt
+        Me.TextBox1.Text = ""
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        Me.TextBox2.Text = wav2Defolt
+        Me.TextBox2.Text = ""
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        Me.TextBox3.Text = wav3Defolt
+        Me.TextBox3.Text = ""
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        Me.TextBox4.Text = wav4Defolt
+        Me.TextBox4.Text = ""
     End Sub
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        Me.TextBox5.Text = wav5Defolt
+        Me.TextBox5.Text = ""
     End Sub
 
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
-        Me.TextBox6.Text = wav6Defolt
+        Me.TextBox6.Text = ""
     End Sub
 
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
-        Me.TextBox7.Text = wav7Defolt
+        Me.TextBox7.Text = ""
     End Sub
 
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
-        Me.TextBox8.Text = wav8Defolt
+        Me.TextBox8.Text = ""
     End Sub
 
     ''' <summary>

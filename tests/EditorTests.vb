@@ -140,18 +140,29 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub TestPrintDrawsItsSquareThenOpensTheTuningDialog()
+    Public Sub TestPrintDrawsItsSquareThenItsTuningMovesTheMargin()
         Dim editor As Editor = NewLayout()
         Dim printer As PrintController = prin.PrintController
         Dim controller As New PreviewPrintController
         prin.PrintController = controller
+        SaveSetting("pointPrint", "margin", "x", "5")
         Try
-            Using dialogs As New Dialogs(DialogResult.Cancel)
+            Using dialogs As New Dialogs(New Action(Of Form)(Sub(window)
+                                                                 Dim tuning As Form12 = window
+                                                                 tuning.NumericUpDown1.Value = 3
+                                                                 tuning.NumericUpDown2.Value = 2
+                                                                 tuning.Button1.PerformClick()
+                                                             End Sub))
                 Run(editor, "MenuItem14_Click", Nothing, EventArgs.Empty)
                 Assert.Equal({"位置合せ"}, dialogs.Seen)
             End Using
+            Assert.Equal({"プリンタマージン以下には設定できません"}, Entered(editor, 1, 1, 50, 20))
+            Assert.Equal({"8", "2"}, {editor.TextBox2.Text, editor.TextBox1.Text})
         Finally
             prin.PrintController = printer
+            SaveSetting("pointPrint", "margin", "x", "0")
+            SaveSetting("pointPrint", "tuning", "x", "0")
+            SaveSetting("pointPrint", "tuning", "y", "0")
         End Try
         Dim ink As List(Of PointF) = Inked(controller.GetPreviewPageInfo.Single)
         Assert.NotEmpty(ink)
@@ -231,9 +242,13 @@ Public Class EditorTests
     <Fact>
     Public Sub FastExportShowsTheAreasInExcel()
         Dim editor As Editor = NewLayout()
+        editor.RadioButton22.Checked = True
+        Assert.Empty(Entered(editor, 200, 10, 50, 20))
         Dim sheet As String = Shown(Sub() editor.Button12.PerformClick())
         Assert.Contains("2" & vbTab & "a" & vbTab & "100" & vbTab & "70" & vbTab & "60" & vbTab & "30", sheet)
         Assert.Contains("キック 50m", sheet)
+        ' Column AD holds rc, as エクセル読み込み reads it back.
+        Assert.EndsWith(vbTab & "0" & vbTab & "True" & vbTab, sheet.Split({vbCrLf}, StringSplitOptions.None)(3))
         editor.Close()
     End Sub
 
@@ -279,19 +294,32 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub PrinterMarginIsTheMarginPlusTheTuning()
-        SaveSetting("pointPrint", "margin", "x", "5")
-        SaveSetting("pointPrint", "tuning", "x", "2")
-        Try
-            Dim editor As Editor = NewLayout()
-            Assert.Equal({"プリンタマージン以下には設定できません"}, Entered(editor, 200, 6, 50, 20))
-            Assert.Equal("7", editor.TextBox2.Text)
-            Assert.Empty(Entered(editor, 200, 7, 50, 20))
-            editor.Close()
-        Finally
-            SaveSetting("pointPrint", "margin", "x", "0")
-            SaveSetting("pointPrint", "tuning", "x", "0")
-        End Try
+    Public Sub PreviewAfterThePrinterDialogsOKShowsThePageAndPrintsNothing()
+        Dim editor As Editor = NewLayout()
+        Dim printer As PreviewPrintController = PrinterChosen(Sub() Run(editor, "MenuItem15_Click", Nothing, EventArgs.Empty))
+        Dim pages As Integer
+        Using New Dialogs(New Action(Of Form)(Sub(preview)
+                                                   Dim control As PrintPreviewControl = CType(preview, PrintPreviewDialog).PrintPreviewControl
+                                                   Run(control, "GeneratePreview")
+                                                   pages = CType(Field(control, "page_infos"), Array).Length
+                                                   preview.Close()
+                                               End Sub))
+            Run(editor, "MenuItem7_Click", Nothing, EventArgs.Empty)
+        End Using
+        prin.PrintController = New StandardPrintController
+        Assert.Equal(1, pages)
+        Assert.Empty(printer.GetPreviewPageInfo)
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HelpButtonHandsOverTheHelpFileAndTheGapBeforeItDoesNothing()
+        Dim editor As New Editor
+        editor.Show()
+        Dim click = Sub(index As Integer) Run(editor, "ToolBar1_ButtonClick", editor.ToolBar1, New ToolBarButtonClickEventArgs(editor.ToolBar1.Buttons(index)))
+        Assert.EndsWith("\help_d.chm", Browsed(Sub() click(12)).Single)
+        Assert.Empty(Browsed(Sub() click(11)))
+        editor.Close()
     End Sub
 
     <Fact>

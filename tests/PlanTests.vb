@@ -59,6 +59,7 @@ Public Class PlanTests
     Public Sub SavingDropsMenusWithoutStrokeAndStrokesWithoutName()
         Dim main As Form2 = NewPlan()
         CType(main.DataGridView1.DataSource, DataTable).Rows.Add(3, 0, 1, 1, 0, 100, "")
+        CType(main.DataGridView1.DataSource, DataTable).Rows.Add(4, 0, 1, 1, 0, 100, "")
         CType(main.DataGridView2.DataSource, DataTable).Rows.Add(3, "3", "", "")
         Dim opened As Form2 = PlanTests.Opened(Saved(main))
         Assert.Equal(2, Rows(opened.DataGridView1).Length)
@@ -132,7 +133,7 @@ Public Class PlanTests
             Run(main, "コントロールパネルCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal({12D, 45D}, {shown.NumericUpDown1.Value, shown.NumericUpDown12.Value})
-        Assert.Equal({sound, wav2Defolt}, {shown.TextBox1.Text, shown.TextBox2.Text})
+        Assert.Equal({sound, ""}, {shown.TextBox1.Text, shown.TextBox2.Text})
         Dim settings As DataTable = Form2.makemessTable
         Assert.Equal({sound, "12"}, {settings.Rows(0)("メッセージ"), settings.Rows(0)("タイミング").ToString})
         Assert.Equal("45", settings.Rows(10)("タイミング").ToString)
@@ -149,6 +150,7 @@ Public Class PlanTests
             Run(main, "バージョン情報VToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Contains(GetType(Form2).Assembly.GetName.Version.ToString, text)
+        Assert.StartsWith("サークルマネージャ", text)
     End Sub
 
     <Fact>
@@ -162,9 +164,13 @@ Public Class PlanTests
     End Sub
 
     <Fact>
-    Public Sub StrokeDropDownShowsNamesAndStoresTheirIDs()
-        Dim main As Form2 = Opened(Saved(NewPlan()))
+    Public Sub StrokeDropDownShowsNamesAndStoresTheirIDsAfterASecondLoad()
+        Dim main As Form2 = NewPlan()
+        Using New Dialogs(Saved(main))
+            Run(main, "開くLToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
         Dim grid As DataGridView = main.DataGridView1
+        Assert.True(grid.Columns("種目").Visible)
         Assert.Equal({"フリー", "バック"}, {grid.Rows(0).Cells("種目").FormattedValue, grid.Rows(1).Cells("種目").FormattedValue})
         grid.CurrentCell = grid.Rows(1).Cells("種目")
         grid.BeginEdit(True)
@@ -173,6 +179,19 @@ Public Class PlanTests
         combo.Text = "フリー"
         grid.EndEdit()
         Assert.Equal(1, CType(grid.DataSource, DataTable).Rows(1)("種目"))
+        Dim opened As Form2 = PlanTests.Opened(Saved(main))
+        Assert.Equal("2,1,1,1,0,100,", Rows(opened.DataGridView1)(1))
+        main.Close()
+        opened.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EnteringTheNewRowsStrokeCellOpensItsDropDown()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
+        Dim grid As DataGridView = main.DataGridView1
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+        grid.BeginEdit(True)
+        Assert.IsAssignableFrom(Of ComboBox)(grid.EditingControl)
         main.Close()
     End Sub
 
@@ -195,19 +214,6 @@ Public Class PlanTests
 
     <Fact>
     Public Sub AboutOpensTheWebPageThroughTheBrowser()
-        Dim browser As String = Path.Combine(Path.GetTempPath, "browser-" & Guid.NewGuid.ToString)
-        Directory.CreateDirectory(browser)
-        File.WriteAllText(Path.Combine(browser, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & browser & "/url""" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(browser, "xdg-open")).WaitForExit()
-        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", browser & ":" & searchPath)
-        Run(New Form2, "サークルマネージャについてCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
-        Environment.SetEnvironmentVariable("PATH", searchPath)
-        Dim url As String = Path.Combine(browser, "url")
-        For wait As Integer = 1 To 50
-            If File.Exists(url) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal("http://www.swim-circle.example/swim/swim.html", File.ReadAllText(url).Trim)
+        Assert.Equal({"http://www.swim-circle.example/swim/swim.html"}, Browsed(Sub() Run(New Form2, "サークルマネージャについてCToolStripMenuItem_Click", Nothing, EventArgs.Empty)))
     End Sub
 End Class

@@ -51,13 +51,18 @@ Public Class PrintTests
         sheet.TextBox2.Text = "朝練"
         sheet.TextBox3.Text = "山田"
         Dim shown As New List(Of String)
+        Dim printer As Drawing.Printing.PreviewPrintController = Nothing
         For Each pass As Integer In {1, 2}
+            ' The second preview comes after プリンタ設定's OK.
+            If pass = 2 Then printer = PrinterChosen(Sub() Run(sheet, "プリンタ設定WToolStripMenuItem_Click", Nothing, EventArgs.Empty))
             Using dialogs As New Dialogs(DialogResult.OK, DialogResult.Cancel, DialogResult.OK, Preview(shown))
                 Run(sheet, "実行AToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                 Assert.Equal({trialMessage, "登録", "プレビューだけの表示になります", "印刷プレビュー"}, dialogs.Seen)
             End Using
         Next
+        prin.PrintController = New Drawing.Printing.StandardPrintController
         Assert.Equal({"2 pages, 2 counted, 1 handler, print False", "2 pages, 2 counted, 1 handler, print False"}, shown)
+        Assert.Empty(printer.GetPreviewPageInfo)
         Assert.Equal(30, tableRow)
         Assert.Equal("バック", tabelDatum(29, 1))
         Assert.Equal({"朝練", "山田"}, {formDatum(4), formDatum(5)})

@@ -27,4 +27,39 @@ Module Privates
         If type.GetField(name, all) IsNot Nothing Then Return type.GetField(name, all).GetValue(target)
         Return type.GetProperty(name, all).GetValue(target)
     End Function
+
+    ''' <summary>
+    ''' Runs action with a browser that writes down each address it is handed, and returns them
+    ''' once the first has come, or none after 5 seconds.
+    ''' </summary>
+    Function Browsed(ByVal action As Action) As String()
+        Dim browser As String = IO.Path.Combine(IO.Path.GetTempPath, "browser-" & Guid.NewGuid.ToString)
+        IO.Directory.CreateDirectory(browser)
+        IO.File.WriteAllText(IO.Path.Combine(browser, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> """ & browser & "/url""" & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(browser, "xdg-open")).WaitForExit()
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", browser & ":" & searchPath)
+        action()
+        Environment.SetEnvironmentVariable("PATH", searchPath)
+        Dim url As String = IO.Path.Combine(browser, "url")
+        For wait As Integer = 1 To 50
+            If IO.File.Exists(url) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Threading.Thread.Sleep(200)
+        Return If(IO.File.Exists(url), IO.File.ReadAllLines(url), {})
+    End Function
+
+    ''' <summary>
+    ''' Answers the printer dialog that action opens with its OK button. The document prints into
+    ''' the controller returned instead of the printer, so a test sees what would be printed.
+    ''' </summary>
+    Function PrinterChosen(ByVal action As Action) As Drawing.Printing.PreviewPrintController
+        Dim printer As New Drawing.Printing.PreviewPrintController
+        prin.PrintController = printer
+        Using New Dialogs(New Action(Of Form)(Sub(window) Run(Field(window, "owner"), "OnClickOkButton", Nothing, EventArgs.Empty)))
+            action()
+        End Using
+        Return printer
+    End Function
 End Module
