@@ -528,6 +528,9 @@ Public Class Form2
         End If
 
         ' The 種目 combo of an earlier load is not generated from the table, so rebinding keeps it.
+        ' Mono's grid keeps its new row through the column changes and leaves it a cell short, so
+        ' the new row is dropped until the combo is made.
+        DataGridView1.AllowUserToAddRows = False
         If DataGridView1.Columns.Contains("種目") Then DataGridView1.Columns.Remove("種目")
         DataGridView1.DataSource = dTbl1Copy
 
@@ -548,6 +551,7 @@ Public Class Form2
         DataGridView2.DataSource = dTbl2Copy
         ' Must run after the main grid is bound, because it adds the stroke combo column to it.
         Call controlDisplay(fileName)
+        DataGridView1.AllowUserToAddRows = True
 
         dTbl3 = dSet2.Tables("設定_テーブル").Copy
 

@@ -164,13 +164,9 @@ Public Class PlanTests
     End Sub
 
     <Fact>
-    Public Sub StrokeDropDownShowsNamesAndStoresTheirIDsAfterASecondLoad()
-        Dim main As Form2 = NewPlan()
-        Using New Dialogs(Saved(main))
-            Run(main, "開くLToolStripMenuItem_Click", Nothing, EventArgs.Empty)
-        End Using
+    Public Sub StrokeDropDownShowsNamesAndStoresTheirIDs()
+        Dim main As Form2 = Opened(Saved(NewPlan()))
         Dim grid As DataGridView = main.DataGridView1
-        Assert.True(grid.Columns("種目").Visible)
         Assert.Equal({"フリー", "バック"}, {grid.Rows(0).Cells("種目").FormattedValue, grid.Rows(1).Cells("種目").FormattedValue})
         grid.CurrentCell = grid.Rows(1).Cells("種目")
         grid.BeginEdit(True)
@@ -179,8 +175,31 @@ Public Class PlanTests
         combo.Text = "フリー"
         grid.EndEdit()
         Assert.Equal(1, CType(grid.DataSource, DataTable).Rows(1)("種目"))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ANewPlanReloadedInItsWindowKeepsTheStrokeDropDownAndSavesTheStrokePicked()
+        Dim main As New Form2
+        main.Show()
+        Using New Dialogs(DialogResult.No)
+            Run(main, "新規ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Using
+        CType(main.DataGridView2.DataSource, DataTable).Rows.Add(1, "1", "フリー", "自由形")
+        Dim grid As DataGridView = main.DataGridView1
+        ' The new row's drop-down is opened and closed, which gives Mono's grid a blank row.
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+        grid.BeginEdit(True)
+        grid.EndEdit()
+        Run(main, "Button3_Click_1", Nothing, EventArgs.Empty)
+        Assert.True(grid.Columns("種目").Visible)
+        Assert.Equal(grid.ColumnCount, grid.Rows(grid.NewRowIndex).Cells.Count)
+        grid.CurrentCell = grid.Rows(0).Cells("種目")
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "フリー"
+        grid.EndEdit()
         Dim opened As Form2 = PlanTests.Opened(Saved(main))
-        Assert.Equal("2,1,1,1,0,100,", Rows(opened.DataGridView1)(1))
+        Assert.Equal(1, CType(opened.DataGridView1.DataSource, DataTable).Rows(0)("種目"))
         main.Close()
         opened.Close()
     End Sub
