@@ -165,15 +165,9 @@ Partial Public Class Editor
             ' 0.5 shows the page at 50 percent.
             dlg.PrintPreviewControl.Zoom = 0.5
             dlg.Document = prin
-            ' Mono's preview leaves its own controller on the document: the printer's is put back.
-            Dim printer As PrintController = prin.PrintController
-            ' Mono's preview prints through a status-dialog controller it finds on the document,
-            ' and the printer dialog's OK leaves one there: a plain one makes it use its own.
-            prin.PrintController = New StandardPrintController
             AddHandler prin.PrintPage, AddressOf prin_PrintPage2
-            dlg.ShowDialog()
+            showPreview(dlg)
             RemoveHandler prin.PrintPage, AddressOf prin_PrintPage2
-            prin.PrintController = printer
             dlg.Dispose()
             dlg.PrintPreviewControl.Dispose()
             dlg = Nothing

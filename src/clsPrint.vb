@@ -182,13 +182,7 @@ Public Class clsPrint
         End If
 
         print_Preview2.Document = prin
-        ' Mono's preview leaves its own controller on the document: the printer's is put back.
-        Dim printer As System.Drawing.Printing.PrintController = prin.PrintController
-        ' Mono's preview prints through a status-dialog controller it finds on the document, and
-        ' the printer dialog's OK leaves one there: a plain one makes it use its own.
-        prin.PrintController = New System.Drawing.Printing.StandardPrintController
-        Dim resp As DialogResult = print_Preview2.ShowDialog()
-        prin.PrintController = printer
+        Dim resp As DialogResult = showPreview(print_Preview2)
         ' The handler Printload added leaves with its preview; left on the shared prin, it would draw
         ' every page of a later print again, from its own rows and pages.
         RemoveHandler prin.PrintPage, AddressOf prin_PrintPage

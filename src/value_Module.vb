@@ -45,6 +45,18 @@ Module value_Module
     Public prin As New System.Drawing.Printing.PrintDocument
 
     ''' <summary>
+    ''' Shows a preview of prin. Mono's preview prints through a status-dialog controller it finds
+    ''' on the document, and the printer dialog's OK leaves one there, so a plain one is set first;
+    ''' the preview leaves its own behind, so the printer's is put back after.
+    ''' </summary>
+    Public Function showPreview(ByVal dlg As PrintPreviewDialog) As DialogResult
+        Dim printer As System.Drawing.Printing.PrintController = prin.PrintController
+        prin.PrintController = New System.Drawing.Printing.StandardPrintController
+        showPreview = dlg.ShowDialog()
+        prin.PrintController = printer
+    End Function
+
+    ''' <summary>
     ''' Opens a web page in the browser. Mono's shell execute opens no URL, so there it goes to
     ''' xdg-open, as the desktop would.
     ''' </summary>
