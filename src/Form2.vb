@@ -527,6 +527,17 @@ Public Class Form2
             dTbl1Copy = dTbl1.Clone
         End If
 
+        ' An edit left open would be committed into the columns of the next table. Mono's grid also
+        ' keeps its flag for a new row being entered (new_row_editing) across a new data source,
+        ' and then makes no new row and shows the last row as the new one. No public member clears
+        ' it without entering the new row again, so it is cleared here.
+        Dim newRowEditing As System.Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", _
+            System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)
+        For Each grid As DataGridView In New DataGridView() {DataGridView1, DataGridView2}
+            grid.CancelEdit()
+            If newRowEditing IsNot Nothing Then newRowEditing.SetValue(grid, False)
+        Next
+
         ' The 種目 combo of an earlier load is not generated from the table, so rebinding keeps it.
         ' Mono's grid keeps its new row through the column changes and leaves it a cell short, so
         ' the new row is dropped until the combo is made.

@@ -205,6 +205,23 @@ Public Class PlanTests
     End Sub
 
     <Fact>
+    Public Sub OpeningAPlanAfterAClickOnTheNewRowOrWithADropDownOpenShowsItWhole()
+        Dim file As String = Saved(NewPlan())
+        Dim main As Form2 = Opened(file)
+        Dim strokes As DataGridView = main.DataGridView2
+        Dim cell As Drawing.Rectangle = strokes.GetCellDisplayRectangle(3, strokes.NewRowIndex, False)
+        Run(strokes, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0))
+        main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("種目")
+        main.DataGridView1.BeginEdit(True)
+        Using dialogs As New Dialogs(file)
+            Run(main, "開くLToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(1, dialogs.Seen.Count)
+        End Using
+        Assert.Equal({3, 3}, {main.DataGridView1.Rows.Count, strokes.Rows.Count})
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub EnteringTheNewRowsStrokeCellOpensItsDropDown()
         Dim main As Form2 = Opened(Saved(NewPlan()))
         Dim grid As DataGridView = main.DataGridView1
