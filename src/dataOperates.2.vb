@@ -95,13 +95,7 @@ Partial Class dataOperates
             contentValue = Row(baseValue)
             listType = CStr(dataKind(ic))
 
-            ' DBNull becomes "" for the middle columns only. For a numeric type "" fails to
-            ' convert and is written as 0.
-            If IsDBNull(Row(baseValue)) Then
-                contentValue = ""
-            End If
-
-
+            ' DBNull is passed on as it is, and typeData writes it as NULL.
             createCommDel &= baseValue & " = " & typeData(contentValue, listType) & ", "
 
         Next

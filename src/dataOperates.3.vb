@@ -31,9 +31,10 @@ Partial Class dataOperates
             sqlCom = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" _
                             & databeseName & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
         ElseIf extStr = ".csv" Then
+            ' The text driver's source is the file's folder, and the file is named as the table.
             ' HDR=NO makes the first line data, and columns get default names F1, F2 and so on.
             sqlCom = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" _
-                            & databeseName & "\" & ";Extended Properties=""Text;HDR=NO;FMT=Delimited"""
+                            & Path.GetDirectoryName(databeseName) & "\" & ";Extended Properties=""Text;HDR=NO;FMT=Delimited"""
         ElseIf extStr = ".xls" Then
 
             sqlCom = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" _
@@ -162,8 +163,8 @@ Partial Class dataOperates
     Public Shared Function dataNum_(ByVal typeStr As String) As Integer
         Dim resultNum As Integer
 
-        ' Maps .NET type names to the numeric codes used by typeData_ and typeSql. Boolean gives
-        ' 1, and unmapped or unknown names give 0; neither code matches a case in those functions.
+        ' Maps .NET type names to the numeric codes used by typeData_ and typeSql. Unmapped or
+        ' unknown names give 0, which matches no case in those functions.
         Select Case typeStr
             Case "System.Boolean"
                 resultNum = 1
@@ -256,7 +257,8 @@ Partial Class dataOperates
 
         ' ID Int32, Name String and Price Decimal give "CREATE TABLE t(ID AUTOINCREMENT CONSTRAINT
         ' PrimaryKey PRIMARY KEY,Name TEXT(50),Price CURRENCY)". With a single column the loop is
-        ' empty, so that column gets its mapped type and no key.
+        ' empty, so the header is written here and that column gets its mapped type and no key.
+        If Not ifTete Then sqlcomm = "CREATE TABLE " & tableName & "("
         sqlcomm += columnList(columnList.Count - 1) & " " & interpretAccess(CStr(dataType(columnList.Count - 1))) & ")"
 
         dbcomm.CommandText = sqlcomm
@@ -416,6 +418,9 @@ Partial Class dataOperates
     ''' <remarks></remarks>
     Friend Function typeData(ByVal dataStr As Object, ByVal typeName As String) As String
 
+        ' DBNull is written as NULL, so a stored null stays null. Only a Yes/No column, which holds
+        ' no null, gets NO instead.
+        If IsDBNull(dataStr) AndAlso typeName <> "System.Boolean" Then Return "NULL"
         Select Case typeName
             Case "System.Boolean"
                 ' DBNull and any value not equal to "True" are written as the Access literal NO.
@@ -431,15 +436,14 @@ Partial Class dataOperates
                 Return "∞"
             Case "System.Char", "System.String"
                 Try
-                    ' Quotes are doubled, so O'Neil becomes 'O''Neil'. DBNull fails CStr and is
-                    ' written as empty text, not NULL.
+                    ' Quotes are doubled, so O'Neil becomes 'O''Neil'.
                     Return "'" & Replace(CStr(dataStr), "'", "''") & "'"
                 Catch ex As Exception
                     Return "''"
                 End Try
             Case "System.DateTime"
                 Try
-                    ' CStr uses the current culture's date format. DBNull gives "##".
+                    ' CStr uses the current culture's date format.
                     Return "#" & CStr(CDate(dataStr)) & "#"
                 Catch ex As Exception
                     Return "##"
@@ -452,8 +456,8 @@ Partial Class dataOperates
                 End Try
             Case "System.Int16"
                 Try
-                    ' A failed conversion, DBNull included, is written as 0. CInt rounds half to
-                    ' even, so "2.5" becomes 2.
+                    ' A failed conversion is written as 0. CInt rounds half to even, so "2.5"
+                    ' becomes 2.
                     Return CStr(CInt(dataStr))
                 Catch ex As Exception
                     Return "0"
@@ -511,6 +515,8 @@ Partial Class dataOperates
 
         ' Codes 18 and 19 are both written as quoted text. A code without a case returns Nothing.
         Select Case typeNum
+            Case 1          'Boolean:1
+                Return If(Not IsDBNull(dataStr) AndAlso dataStr = "True", "YES", "NO")
             Case 18         'CHAR:18
                 Try
                     Return "'" & Replace(CStr(dataStr), "'", "''") & "'"
@@ -570,10 +576,12 @@ Partial Class dataOperates
 
         ' Maps dataNum_ codes to Access column types. An unknown code returns Nothing.
         Select Case typeNum
+            Case 1
+                typeSql = "YESNO"
             Case 17
                 typeSql = "MEMO"
             Case 18, 19
-                typeSql = "TEXT(50))"
+                typeSql = "TEXT(50)"
             Case 16         'Date:16
                 typeSql = "DATE"
             Case 15         'Decimal:15

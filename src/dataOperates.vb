@@ -145,9 +145,8 @@ Public Class dataOperates
         Dim indx As Integer
 
         For Each lRow As DataRow In localTable.Rows
-            ' Reading the Original version needs every row to have one. A row still in Added state
-            ' makes this line throw.
-            indx = CInt(lRow(1, DataRowVersion.Original))
+            ' The current version is read, so a row still in Added state is moved as the others are.
+            indx = CInt(lRow(1))
             ' Column 0 is the row ID and column 1 is its position. Moving up, from 5 to 2, shifts
             ' the other rows at positions 2, 3 and 4 down to 3, 4 and 5.
             If changeNun < originNun Then
@@ -384,8 +383,8 @@ Public Class dataOperates
         SqlList.Clear()
 
         ' DataRow の配列を取得 
-        Dim drs As DataRow() = localTable.Select(columnList(0) & " = MAX(ID) ", "")
-        maxId = CInt(drs(0).Item(columnList(0)))
+        Dim drs As DataRow() = localTable.Select(columnList(0) & " = MAX(" & columnList(0) & ") ", "")
+        If drs.Length > 0 Then maxId = CInt(drs(0).Item(columnList(0)))
         maxId += 1
 
         ' Statements are queued in table row order, not grouped by kind.
@@ -406,11 +405,12 @@ Public Class dataOperates
 
                     ' UPDATE never sets column 0 and matches on the original ID. A changed ID is
                     ' therefore written as a DELETE of the old ID followed by an INSERT of the
-                    ' whole row.
+                    ' whole row, once the user confirms it; Cancel leaves the row out.
                     If putRowList.Item(columnList(0), DataRowVersion.Original) <> putRowList.Item(columnList(0)) Then
-                        MessageBox.Show("IDが変更されています", "確認", System.Windows.Forms.MessageBoxButtons.OKCancel, System.Windows.Forms.MessageBoxIcon.Question)
-                        SqlList.Add(deleteData(tableName, dataType, columnList, putRowList))
-                        SqlList.Add(createData(tableName, dataType, columnList, putRowList))
+                        If MessageBox.Show("IDが変更されています", "確認", System.Windows.Forms.MessageBoxButtons.OKCancel, System.Windows.Forms.MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.OK Then
+                            SqlList.Add(deleteData(tableName, dataType, columnList, putRowList))
+                            SqlList.Add(createData(tableName, dataType, columnList, putRowList))
+                        End If
 
                     Else
                         ' Same ID, so this is one UPDATE keyed on the original ID.
@@ -493,6 +493,10 @@ Public Class dataOperates
         Catch ex As Exception
             Dim strex As String = ex.ToString
             MessageBox.Show("エラー1011" & vbCrLf & vbCrLf & "データベースに接続できません", nicName, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
+            dbcomm.Dispose()
+            dbcon.Close()
+            oleDbDataAdapter1.Dispose()
+            oleDbCommandBuilder1.Dispose()
             Exit Function
         End Try
 

@@ -170,7 +170,9 @@ Module filer
                                     fileBuf = fileBuf & ":" & fileSlpStr(fileLoop)
                                 Next
                             End If
-                            fileBuf = fileStr & "\"
+                            ' "C:a.txt" gives "C:", and a bare file name gives "", its folder being
+                            ' the current one.
+                            fileBuf = If(UBound(fileSlpStr) > 0, fileBuf & ":", "")
                         Else
                             ' All segments but the last are joined back with "\" and a trailing
                             ' "\" is added. "C:\work\a.txt" gives "C:\work\".
@@ -197,7 +199,7 @@ Module filer
                             fileBuf = fileBuf & ":" & fileSlpStr(fileLoop)
                         Next
                     End If
-                    fileBuf = fileStr & "\"
+                    fileBuf = If(UBound(fileSlpStr) > 0, fileBuf & ":", "")
                 Else
                     fileSlpStr = Split(fileStr, "\")
                     fileBuf = fileSlpStr(0)
@@ -290,8 +292,8 @@ Module filer
             System.Diagnostics.Debug.WriteLine(System.IO.Path.GetFullPath("test.txt"))
             System.Diagnostics.Debug.WriteLine(System.IO.Path.GetFullPath("../../"))
         End Function
-        Public Sub changeExt(ByVal filePath As String, ByVal newExt As String)
-            System.IO.Path.ChangeExtension(filePath, "." + newExt)
+        Public Sub changeExt(ByRef filePath As String, ByVal newExt As String)
+            filePath = System.IO.Path.ChangeExtension(filePath, "." + newExt)
         End Sub
 
     End Class
