@@ -39,7 +39,7 @@ Partial Public Class Form14
                     whereString = whereString + " WHERE " + w
                     b = True
                 Else
-                    whereString = whereString + ", " + w
+                    whereString = whereString + " AND " + w
                 End If
             Next
 
@@ -218,7 +218,7 @@ Partial Public Class Form14
     Private Sub TextBox8_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         If ((e.KeyChar < "0"c Or e.KeyChar > "9"c)) And (CStr(e.KeyChar) <> vbBack) Then
             e.Handled = True
-        ElseIf TextBox8.Text.Length > 2 Then
+        ElseIf TextBox8.Text.Length - TextBox8.SelectionLength >= 2 And CStr(e.KeyChar) <> vbBack Then
             e.Handled = True
         End If
     End Sub
@@ -298,6 +298,7 @@ Partial Public Class Form14
         currentRow = 0
 
 
+        ppd = New PrintPreviewDialog
         ppd.ResetText()
         ppd.Refresh()
         ppd.PrintPreviewControl.Refresh()

@@ -13,7 +13,7 @@ Partial Public Class Form14
         Dim c As Boolean = True
         If Not writeFlg Then Return c
         Dim searchBoxNum As Integer
-        Dim XposNew As Single
+        Dim XposNew As Single = startX
         Dim YposNew As Single
         If rectAngs(i).fc Then
             ' Centres one text line vertically. For example, he 40 with a line height of 10 gives
@@ -51,17 +51,17 @@ Partial Public Class Form14
             Dim mgnLft As Single = GetSetting(regName, "ajust", "h", 0.5)
             Dim strWidth As Single = e.Graphics.MeasureString(printText, printFont).Width
             Dim stringBrush As Brush = intIntobrush(rectAngs(i).sc)
-            If searchBoxNum > 0 Then
-            ElseIf searchBoxNum < 0 Then
-                searchBoxNum *= -1
-            ElseIf rectAngs(i).id Then
-                x = (startX + (limitWidth - strWidth)) + XoffSet
-            ElseIf rectAngs(i).ic Then
+            If searchBoxNum < 0 Then searchBoxNum *= -1
+            ' Every line is aligned by its own width in the box it goes into: box i, or the linked
+            ' box searchNewbox gave, whose left edge is XposNew.
+            If rectAngs(If(searchBoxNum = 0, i, searchBoxNum)).id Then
+                x = (XposNew + (limitWidth - strWidth)) + XoffSet
+            ElseIf rectAngs(If(searchBoxNum = 0, i, searchBoxNum)).ic Then
                 ' Centres the line, then shifts it left by mgnLft average character widths. For
                 ' example, width 60 over 6 chars with mgnLft 0.5 shifts it 5 left.
-                x = (startX + ((limitWidth - strWidth) / 2)) - ((strWidth / printText.Length)) * mgnLft + XoffSet
+                x = (XposNew + ((limitWidth - strWidth) / 2)) - ((strWidth / printText.Length)) * mgnLft + XoffSet
             Else
-                x = startX + XoffSet
+                x = XposNew + XoffSet
             End If
             ' A nonzero repeatEnd advances positions without drawing.
             If repeatEnd = 0 Then e.Graphics.DrawString(printText, printFont, stringBrush, x, y)
@@ -79,13 +79,6 @@ Partial Public Class Form14
                         y = YposNew + (rectAngs(searchBoxNum).he - printFont.GetHeight(e.Graphics)) + YoffSet
                     Else
                         y = YposNew + YoffSet
-                    End If
-                    If rectAngs(searchBoxNum).id Then
-                        x = (XposNew + (limitWidth - strWidth)) + XoffSet
-                    ElseIf rectAngs(searchBoxNum).ic Then
-                        x = (XposNew + ((limitWidth - strWidth) / 2)) - ((strWidth / printText.Length)) * mgnLft + XoffSet
-                    Else
-                        x = XposNew + XoffSet
                     End If
                 ElseIf searchBoxNum < 0 Then
                     y += printFont.GetHeight(e.Graphics)

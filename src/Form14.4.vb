@@ -66,6 +66,7 @@ Partial Public Class Form14
                 ' A shape with no line width gets a thin guide outline.
                 e.Graphics.DrawRectangle(sTb, startX, startY, limitWidth, limitBottom)
             End If
+            sTb.Dispose()
         Else
             ' In frame mode, a shape with no line width draws nothing.
             If rectAngs(i).lw > 0 And rectFlg = True Then
@@ -88,6 +89,7 @@ Partial Public Class Form14
                 End If
             End If
         End If
+        sP.Dispose()
     End Sub
 
 End Class

@@ -13,6 +13,9 @@ Partial Public Class Form14
         Dim secondFlg As Boolean = True
         Dim drawBrush As Brush
         Dim boxIndex As Integer
+        ' The left and top of the box the columns go into: box i, then each linked box.
+        Dim marginLeft As Single = startX
+        Dim marginTop As Single = startY
 
         ' Returns True without drawing or consuming text.
         If writeFlg = False Then GoTo ExitSubJMP
@@ -34,7 +37,11 @@ Partial Public Class Form14
 
         y = startY
 
+        ' Each column must also fit across the box, between marginLeft and limitWidth to its right.
+        ' A column shows adjustRate of a line height right of x, and each edge allows that much.
         Do While startY + limitBottom > y + printFont.GetHeight(e.Graphics) AndAlso _
+                marginLeft + limitWidth > x + printFont.GetHeight(e.Graphics) AndAlso _
+                marginLeft < x + printFont.GetHeight(e.Graphics) * adjustRate * 2 AndAlso _
                 printingPosition < printingText.Length 'rectangleの下部まで訳文が余れば繰り返し
 
             Dim currentString As String = ""
@@ -70,18 +77,15 @@ Partial Public Class Form14
 
             drawBrush = intIntobrush(rectAngs(i).sc)
 
-            ' After the first column boxIndex is nonzero, so the y already set for a linked box is
-            ' kept instead of being realigned.
-            If boxIndex > 0 Then
-                'do nothing
-            ElseIf boxIndex < 0 Then
-                boxIndex *= -1
-            ElseIf rectAngs(i).fc Then
-                y = startY + (limitBottom - stringSize) / 2.0F + YoffSet
-            ElseIf rectAngs(i).iu Then
-                y = startY + (limitBottom - stringSize) + YoffSet
+            ' Every column is aligned by its own length in the box it goes into: box i, or the
+            ' linked box searchNewbox gave.
+            If boxIndex < 0 Then boxIndex *= -1
+            If rectAngs(If(boxIndex = 0, i, boxIndex)).fc Then
+                y = marginTop + (limitBottom - stringSize) / 2.0F + YoffSet
+            ElseIf rectAngs(If(boxIndex = 0, i, boxIndex)).iu Then
+                y = marginTop + (limitBottom - stringSize) + YoffSet
             Else
-                y = startY + YoffSet
+                y = marginTop + YoffSet
             End If
 
             ' With repeatEnd nonzero, text is consumed and positions advance, but nothing is
@@ -96,15 +100,8 @@ Partial Public Class Form14
                 boxIndex = searchNewbox(boxIndex)
 
                 If boxIndex > 0 Then
-                    Dim marginLeft As Single = rectAngs(boxIndex).le - marginX
-                    Dim marginTop As Single = rectAngs(boxIndex).tp - marginY
-                    If rectAngs(boxIndex).fc Then
-                        y = marginTop + (limitBottom - stringSize) / 2.0F + YoffSet
-                    ElseIf rectAngs(boxIndex).iu Then
-                        y = marginTop + (limitBottom - stringSize) + YoffSet
-                    Else
-                        y = marginTop + YoffSet
-                    End If
+                    marginLeft = rectAngs(boxIndex).le - marginX
+                    marginTop = rectAngs(boxIndex).tp - marginY
 
                     If rectAngs(boxIndex).id Then
                         x = marginLeft + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
@@ -115,11 +112,12 @@ Partial Public Class Form14
                     End If
 
                 ElseIf boxIndex < 0 Then
-                    x = x + printFont.GetHeight(e.Graphics)
+                    x = x + If(rectAngs(-boxIndex).id, -1, 1) * printFont.GetHeight(e.Graphics)
 
                 End If
             Else
-                x = x + printFont.GetHeight(e.Graphics)
+                ' A right-aligned box takes its further columns leftwards from its right edge.
+                x = x + If(rectAngs(i).id, -1, 1) * printFont.GetHeight(e.Graphics)
 
             End If
         Loop

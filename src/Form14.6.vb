@@ -37,6 +37,7 @@ Partial Public Class Form14
             printingText = printingText.Replace("-", "")
             If printingText.Length <> 7 Then
                 MsgBox("指定の列が郵便番号ではありません" + vbCrLf + vbCrLf + "　エクセルデータを確認ください", , "nicName")
+                stringB.Dispose()
                 Exit Sub
             End If
             ' The pen moves 7 after each of the first three digits and 6.8 after the rest. After
@@ -61,6 +62,7 @@ Partial Public Class Form14
                         x = x + 6.8
                 End Select
             Next
+            stringB.Dispose()
         Else
             ' setY holds the horizontal position of each box. The first box is drawn before the
             ' loop, so seven boxes result.
@@ -88,6 +90,7 @@ Partial Public Class Form14
                 End Select
                 e.Graphics.DrawRectangle(myPen, setY, startY, 6, 8)
             Next
+            myPen.Dispose()
         End If
     End Sub
 
@@ -131,8 +134,8 @@ Partial Public Class Form14
 
     ''' <summary>
     ''' Returns the next index after currrentInd whose cg equals its own. If there is none, it
-    ''' returns -currrentInd (for example 3 gives -3). It returns 0 when currrentInd is the last
-    ''' index, or when it is 0 and nothing matches.
+    ''' returns -currrentInd (for example 3 gives -3), also when currrentInd is the last index. It
+    ''' returns 0 when currrentInd is 0 and nothing matches.
     ''' </summary>
     Private Function searchNewbox(currrentInd As Integer) As Integer
         'オリジナル配列検索関数
@@ -142,6 +145,7 @@ Partial Public Class Form14
         downText = currrentInd
         searchNewbox = 0
         If currrentInd = rectAngs.Length - 1 Then
+            searchNewbox = currrentInd * -1
             Exit Function
         End If
 
@@ -531,6 +535,7 @@ Partial Public Class Form14
         ' The form is repainted before the modal dialog covers it.
         Me.Refresh()
         fm.ShowDialog(Me)
+        fm.Dispose()
     End Sub
 
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs)

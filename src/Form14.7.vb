@@ -300,6 +300,7 @@ Partial Public Class Form14
                     rw += 1
                 Case DataRowState.Deleted
                 Case DataRowState.Modified
+                    rw += 1
                 Case Else
                     rw += 1
             End Select
@@ -491,6 +492,7 @@ Partial Public Class Form14
         Dim fr As New Form12
         Me.Refresh()
         fr.ShowDialog(Me)
+        fr.Dispose()
     End Sub
 
     Private Sub ヘルプToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ヘルプToolStripMenuItem.Click

@@ -77,7 +77,8 @@ Partial Public Class Form14
                     Exit For
                 End If
                 ' アイテム情報を取り出す
-                arrAllItems.Add(tableIem(0))
+                ' The "index:" before each name is dropped, so the names are those of the live path.
+                arrAllItems.Add(tableIem(0).Substring(tableIem(0).IndexOf(":") + 1))
                 ' The text after the first comma must convert to an integer, or CInt throws.
                 arrAllItems.Add(CInt(tableIem(1)))
             Next
@@ -99,8 +100,7 @@ Partial Public Class Form14
 
                 Item = reader.GetName(i).ToString
                 arrAllItems.Add(Item)
-                ' Columns of any other type add a name but no code here, and get no line in the
-                ' file.
+                ' Columns of any other type are left out, as they get no line in the file.
                 If reader.GetDataTypeName(i).ToString = "DBTYPE_I4" Then
                     arrAllItems.Add(9)
                     ' Each file line is index:name,code. For example, an integer first column
@@ -115,6 +115,8 @@ Partial Public Class Form14
                 ElseIf reader.GetDataTypeName(i).ToString = "DBTYPE_WLONGVARCHAR" Then
                     arrAllItems.Add(18)
                     tableItems = tableItems & i.ToString & ":" & Item & ",18" & Chr(13) & Chr(10)
+                Else
+                    arrAllItems.RemoveAt(arrAllItems.Count - 1)
                 End If
             Next
             ' The file is written only when absent. Later schema changes never rewrite it.
@@ -136,7 +138,8 @@ Partial Public Class Form14
                     Exit For
                 End If
                 ' アイテム情報を取り出す
-                arrAllItems.Add(tableIem(0))
+                ' The "index:" before each name is dropped, so the names are those of the live path.
+                arrAllItems.Add(tableIem(0).Substring(tableIem(0).IndexOf(":") + 1))
                 arrAllItems.Add(CInt(tableIem(1)))
             Next
 
@@ -239,7 +242,7 @@ Partial Public Class Form14
                 whrString = whrString + " WHERE " + whereItem
                 setFirst = True
             Else
-                whrString = whrString + ", " + whereItem
+                whrString = whrString + " AND " + whereItem
             End If
         Next
 
