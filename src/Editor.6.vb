@@ -166,16 +166,16 @@ Partial Public Class Editor
         Dim rslt As String = fileOperate("read", arry, "", "openbinary")
         Dim res As String
         Dim bin As New clsBinary
-        Dim index As Short
+        Dim index As Integer
         Dim tmp As String
         If rslt = "" Then Exit Sub
         res = bin.binaryAcccess(True, "", rslt)
         Dim c As Short
-        Dim col As Short
+        Dim col As Integer
         Dim rec As Short
         ' Clearing first makes the Is Nothing branch create slot 0 for the first rectangle.
         Erase rectAngs
-        Dim appay As Short  'end of the master text-sheet
+        Dim appay As Integer  'end of the master text-sheet
         ' The first ";" ends the header. A file with no ";" gives -1 here, and Substring(0, -1)
         ' then throws.
         appay = res.IndexOf(";")
@@ -200,13 +200,12 @@ Partial Public Class Editor
                 ' An empty first field ends reading. This also covers a trailing header entry that
                 ' has no data behind it.
                 If bin.s_MidB(detail, index, length) = "" Then
-                    ReDim Preserve rectAngs(col - 1)
+                    ReDim Preserve rectAngs(rec - 1)
                     GoTo breakPoint
                 End If
 
                 rectAngs(rec).ix = bin.s_MidB(detail, index, length)
-                ' index is a Short. A detail part longer than 32767 bytes overflows on this
-                ' addition.
+                ' index counts bytes through the whole detail part, which many areas take past 32767.
                 index = index + Val(str(col))
 
             ElseIf c = 1 Then
@@ -363,9 +362,9 @@ breakPoint:
         ' .mdb and .mde use Jet 4.0, and .accdb uses ACE 12.0. Any other extension leaves
         ' strConnection unset.
         If stPath = ".mde" Or stPath = ".mdb" Then
-            strConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\データベース\木型日記帳.mdb"
+            strConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & rectAngs(0).gr
         ElseIf stPath = ".accdb" Then
-            strConnection = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=C:\データベース\木型日記帳.mdb"
+            strConnection = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & rectAngs(0).gr
         End If
         CommandText = "Q_日記帳"
 

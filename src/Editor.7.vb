@@ -525,6 +525,8 @@ Partial Public Class Editor
     End Sub
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        ' A layout cleared by MenuItem10 has nothing to write, so neither the dialog nor Excel starts.
+        If rectAngs Is Nothing Then Exit Sub
         Dim prop As New ArrayList
         prop.Add("エクセルfiles/xls")
         prop.Add("エクセルfiles/csv")
@@ -550,7 +552,7 @@ Partial Public Class Editor
         Dim excelShts As Excel.Sheets
         excelShts = excelBk.Worksheets
         excelWs = excelShts.Item(1)
-        ReDim arrRec(rectAngs.Length - 1, 28)
+        ReDim arrRec(rectAngs.Length - 1, 30)
 
         For intBack As Integer = 0 To rectAngs.Length - 1
             arrRec(intBack, 0) = rectAngs(intBack).ix.ToString
@@ -583,13 +585,15 @@ Partial Public Class Editor
             arrRec(intBack, 26) = rectAngs(intBack).gc.ToString
             arrRec(intBack, 27) = rectAngs(intBack).cg.ToString
             arrRec(intBack, 28) = rectAngs(intBack).ci.ToString
+            arrRec(intBack, 29) = rectAngs(intBack).rc.ToString
+            arrRec(intBack, 30) = rectAngs(intBack).ft
 
         Next
         fileNa = fileName
         ' With alerts off, SaveAs overwrites an existing file without prompting. Alerts are
         ' switched back on straight afterwards.
         excelApp.DisplayAlerts = False
-        excelWs.Range(excelWs.Cells(1, 1), excelWs.Cells(rectAngs.Length, 29)).Value = arrRec
+        excelWs.Range(excelWs.Cells(1, 1), excelWs.Cells(rectAngs.Length, 31)).Value = arrRec
         excelWs.SaveAs(fileNa)
         excelApp.DisplayAlerts = True
 

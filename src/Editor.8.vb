@@ -14,9 +14,9 @@ Partial Public Class Editor
     Dim textCnt As Integer
     Dim footerCnt As Integer
     ''' <summary>
-    ''' Loads every row of sheet "swim3" into rectAngs, stopping at the first row whose serial
-    ''' column is blank. Column 1 holds the kind letter, and a kind with a number after it also sets
-    ''' one of the four counts.
+    ''' Loads every row of sheet "swim3", or of a .csv file, into rectAngs, stopping at the first
+    ''' row whose serial column is blank. Column 1 holds the kind letter, and a kind with a number
+    ''' after it also sets one of the four counts.
     ''' </summary>
     Private Sub xlsOpen(ByVal getName As String)
         Using Con As New System.Data.OleDb.OleDbConnection
@@ -26,18 +26,21 @@ Partial Public Class Editor
                     Dim filepath As String = getName
                     Dim sheetname As String = "swim3"  '半始動
                     Dim extension As String = Path.GetExtension(getName)
-                    ' Only .xlsx and .xls set a connection string. Any other extension leaves it
-                    ' empty, so Con.Open throws.
+                    ' Only .xlsx, .xls and .csv set a connection string. Any other extension leaves
+                    ' it empty, so Con.Open throws.
                     If extension = ".xlsx" Then
                         ' Office2007以降(拡張子:.xlsx)
-                        Con.ConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;" & "Data Source=" & filepath & ";" & "Extended Properties=""Excel 12.0;HDR={YES/NO}"""
+                        Con.ConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;" & "Data Source=" & filepath & ";" & "Extended Properties=""Excel 12.0;HDR=YES"""
                     ElseIf extension = ".xls" Then
                         ' Office97-2003(拡張子:.xls)
                         Con.ConnectionString = "provider=Microsoft.jet.OLEDB.4.0;" & "Data source=" & filepath & ";" & "Extended properties=""Excel 8.0;HDR=NO"""
+                    ElseIf extension = ".csv" Then
+                        ' The text driver takes the folder as the data source and the file as the table.
+                        Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & Path.GetDirectoryName(filepath) & "\;" & "Extended Properties=""text;HDR=NO;FMT=Delimited"""
                     End If
                     Con.Open()
                     cmd.Connection = Con
-                    cmd.CommandText = "SELECT * FROM [" & sheetname & "$]"
+                    cmd.CommandText = "SELECT * FROM [" & If(extension = ".csv", Path.GetFileName(filepath), sheetname & "$") & "]"
                     cmd.ExecuteNonQuery()
                     Adapter.SelectCommand = cmd
                     Adapter.Fill(dat, sheetname)
@@ -76,8 +79,9 @@ Partial Public Class Editor
                             End If
                         Catch ex As Exception
                             ' A failure on row 0 is ignored silently. On later rows a message is
-                            ' shown and loading goes on with af left unset. The OK/Cancel choice
+                            ' shown and loading goes on with af left empty. The OK/Cancel choice
                             ' is not read.
+                            rectAngs(x).af = ""
                             If x > 0 Then MessageBox.Show("ヘッダ・フッダ情報を認識できません", nicName, MessageBoxButtons.OKCancel, MessageBoxIcon.None)
                         End Try
                         ' These columns have no blank check, so an empty cell throws and aborts
@@ -92,6 +96,7 @@ Partial Public Class Editor
                         Try
                             rectAngs(x).lk = dtTable.Rows(x)(9)   'linekind
                         Catch ex As Exception
+                            rectAngs(x).lk = ""
                             If x > 0 Then MessageBox.Show("線種情報を認識できません", nicName, MessageBoxButtons.OKCancel, MessageBoxIcon.None)
                         End Try
                         '----------------19
@@ -296,9 +301,9 @@ Partial Public Class Editor
         Next
         For h = 0 To FileDS.Rows.Count - 1
             For g = 0 To FileDS.Columns.Count - 1
-                ' An empty cell adds only a separator, and adds nothing while zz is still empty.
+                ' An empty cell adds only a separator, and adds nothing as the first cell of a row.
                 If IsDBNull(FileDS.Rows(h)(g)) Then
-                    If zz = "" Then
+                    If g = 0 Then
                         zz = zz & ""
                     Else
                         zz = zz & ","
@@ -308,14 +313,14 @@ Partial Public Class Editor
                         Case 9, 32, 64, 65, 66, 109, 132, 164, 165, 166
                             'エクセルのダブルクォーテーションを取る
 
-                            If zz = "" Then
+                            If g = 0 Then
                                 zz = zz & CStr(FileDS.Rows(h)(g))
                             Else
                                 zz = zz & "," & CStr(FileDS.Rows(h)(g))
                             End If
 
                         Case Else
-                            If zz = "" Then
+                            If g = 0 Then
                                 ' Values are wrapped in double quotes as they stand.
                                 zz += CChar("""") + FileDS.Rows(h)(g) + CChar("""")
                             Else

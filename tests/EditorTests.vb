@@ -84,13 +84,16 @@ Public Class EditorTests
     <Fact>
     Public Sub LayoutSavedAsDatOpensAgainWhole()
         Dim editor As Editor = NewLayout()
+        ' Two long texts take the data part past 32767 bytes.
+        Assert.Empty(Entered(editor, 150, 10, 50, 20, New String("泳"c, 9000)))
+        Assert.Empty(Entered(editor, 200, 10, 50, 20, New String("泳"c, 9000)))
         Dim file As String = Saved(editor)
         Dim opened As New Editor
         opened.Show()
         Using New Dialogs(file)
             Run(opened, "MenuItem4_Click", Nothing, EventArgs.Empty)
         End Using
-        Assert.Equal(3, Areas(opened).Length)
+        Assert.Equal(5, Areas(opened).Length)
         Assert.Equal(Areas(editor), Areas(opened))
         Assert.Equal("キック 50m", Areas(opened)(2).st)
         editor.Close()
@@ -328,6 +331,31 @@ Public Class EditorTests
         Dim header() As String = IO.File.ReadAllText(Saved(editor), sjis).Split(";"c)(0).Split(","c)
         Assert.Equal(3 * 31, header.Length)
         Assert.Equal("10", header(2 * 31 + 10))
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExportedCsvReadsBackWholeAndSavesAndAClearedLayoutExportsNothing()
+        Dim editor As Editor = NewLayout()
+        Dim file As String = TempName(".csv")
+        Using New Dialogs(file, DialogResult.OK)
+            editor.Button11.PerformClick()
+        End Using
+        Dim opened As New Editor
+        opened.Show()
+        Using New Dialogs(file)
+            opened.Button10.PerformClick()
+        End Using
+        Assert.Equal(Areas(editor), Areas(opened))
+        Assert.True(IO.File.Exists(Saved(opened)))
+        opened.Close()
+
+        editor = NewLayout()
+        Run(editor, "MenuItem10_Click", Nothing, EventArgs.Empty)
+        Using dialogs As New Dialogs(TempName(".csv"), DialogResult.OK)
+            editor.Button11.PerformClick()
+            Assert.Empty(dialogs.Seen)
+        End Using
         editor.Close()
     End Sub
 End Class
