@@ -82,7 +82,13 @@ Partial Public Class Editor
         Dim exten As String
 
         If fname = "" Then Exit Sub
-        ' Every file is decoded as Shift_JIS, whatever its extension, before parsing.
+        ' A workbook picked through the .xls filter is read as エクセル読み込み reads it.
+        If Path.GetExtension(fname) = ".xls" Then
+            Call xlsOpen(fname)
+            Call drawRectang()
+            Exit Sub
+        End If
+        ' Any other file is decoded as Shift_JIS, whatever its extension, before parsing.
         sr = New StreamReader(fname, System.Text.Encoding.GetEncoding("shift_jis"))
         allstr = sr.ReadToEnd()
         sr.Close()

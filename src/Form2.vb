@@ -20,14 +20,15 @@ Public Class Form2
 
         '']対象行を初期化
         OwnBeginGrabRowIndex = -1
-        If e.Button <> MouseButtons.Left And 0 Then Exit Sub
+        If e.Button <> MouseButtons.Left Then Exit Sub
 
         '']ヒットテスト
         Dim ht As DataGridView.HitTestInfo
         ht = DataGridView1.HitTest(e.X, e.Y)
 
         '']見出し列はチェック対象外
-        If ht.ColumnIndex >= 0 Then Exit Sub
+        ' A press below the rows or on the top-left corner hits no row, and starts no drag.
+        If ht.ColumnIndex >= 0 Or ht.RowIndex < 0 Then Exit Sub
 
         '']開始行インデックス、掴んでドラッグする
         OwnBeginGrabRowIndex = ht.RowIndex
@@ -958,10 +959,12 @@ Public Class Form2
     ''' and 500.
     ''' </summary>
     Private Sub Form2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        SaveSetting(regName, "formpos2", "x", Me.Left)
-        SaveSetting(regName, "formpos2", "y", Me.Top)
-        SaveSetting(regName, "formpos2", "w", Me.Width)
-        SaveSetting(regName, "formpos2", "h", Me.Height)
+        ' A minimized form stands off screen, so the bounds it had before are stored.
+        Dim place As Rectangle = IIf(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds, Me.Bounds)
+        SaveSetting(regName, "formpos2", "x", place.Left)
+        SaveSetting(regName, "formpos2", "y", place.Top)
+        SaveSetting(regName, "formpos2", "w", place.Width)
+        SaveSetting(regName, "formpos2", "h", place.Height)
     End Sub
 
     ''' <summary>
@@ -1092,7 +1095,7 @@ Public Class Form2
         End If
 
         If dgv.Columns(e.ColumnIndex).Name = "秒" AndAlso _
-            e.FormattedValue > 59 Then
+            Val(e.FormattedValue) > 59 Then
             dgv.Rows(e.RowIndex).ErrorText = _
                     "59秒以下で入力ください"
             MessageBox.Show("秒数は59以下で入力ください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1100,21 +1103,21 @@ Public Class Form2
             e.Cancel = True
 
         ElseIf dgv.Columns(e.ColumnIndex).Name = "分" AndAlso _
-            e.FormattedValue > 60 Then
+            Val(e.FormattedValue) > 60 Then
             dgv.Rows(e.RowIndex).ErrorText = _
                     "60分以下で入力ください"
             MessageBox.Show("分数は60以下で入力ください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
 
         ElseIf (dgv.Columns(e.ColumnIndex).Name = "回数") AndAlso _
-            (e.FormattedValue > 50 Or e.FormattedValue < 1) Then
+            (Val(e.FormattedValue) > 50 Or Val(e.FormattedValue) < 1) Then
 
             dgv.Rows(e.RowIndex).ErrorText = _
                     "1～50回以下で入力ください(" & """" & ")"
             MessageBox.Show("回数は1～50以下で入力ください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
         ElseIf (dgv.Columns(e.ColumnIndex).Name = "距離") AndAlso _
-            (e.FormattedValue > 1000 Or e.FormattedValue < 25) Then
+            (Val(e.FormattedValue) > 1000 Or Val(e.FormattedValue) < 25) Then
             dgv.Rows(e.RowIndex).ErrorText = _
                     "25～1000mで入力ください"
             MessageBox.Show("距離は25～1000mで入力ください", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

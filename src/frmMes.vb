@@ -132,10 +132,12 @@ Public Class frmMes
     ''' Bounds are saved only when the form actually closes. Hide does not raise FormClosing.
     ''' </summary>
     Private Sub frmMes_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SaveSetting(regName, "frmMes", "x", CStr(Me.Left))
-        SaveSetting(regName, "frmMes", "y", CStr(Me.Top))
-        SaveSetting(regName, "frmMes", "w", CStr(Me.Width))
-        SaveSetting(regName, "frmMes", "h", CStr(Me.Height))
+        ' A minimized form stands off screen, so the bounds it had before are stored.
+        Dim place As Rectangle = IIf(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds, Me.Bounds)
+        SaveSetting(regName, "frmMes", "x", CStr(place.Left))
+        SaveSetting(regName, "frmMes", "y", CStr(place.Top))
+        SaveSetting(regName, "frmMes", "w", CStr(place.Width))
+        SaveSetting(regName, "frmMes", "h", CStr(place.Height))
     End Sub
 
     Private Sub frmMes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -309,12 +311,10 @@ Public Class frmMes
         Dim filename As String
         filename = Me.getfileName(filterList, Application.StartupPath & "\")
 
-        ' wav7 is written at once, before the dialog result is checked, and without waiting for
-        ' saveSeting.
-        SaveSetting(regName, "file", "wav7", filename)
-
+        ' wav7 is written at once when a file is picked, without waiting for saveSeting.
         If filename <> "" Then
             TextBox7.Text = filename
+            SaveSetting(regName, "file", "wav7", filename)
         End If
     End Sub
 
@@ -327,12 +327,10 @@ Public Class frmMes
         Dim filename As String
         filename = Me.getfileName(filterList, Application.StartupPath & "\")
 
-        ' wav8 is written at once, before the dialog result is checked, and without waiting for
-        ' saveSeting.
-        SaveSetting(regName, "file", "wav8", filename)
-
+        ' wav8 is written at once when a file is picked, without waiting for saveSeting.
         If filename <> "" Then
             TextBox8.Text = filename
+            SaveSetting(regName, "file", "wav8", filename)
         End If
     End Sub
 

@@ -240,6 +240,13 @@ Public Class EditorTests
             Assert.NotNull(editor.PictureBox1.Image)
             editor.Close()
         Next
+        ' An .xls picked through csv読み込み's filter is read as a workbook too.
+        Dim picked As New Editor
+        picked.Show()
+        Using New Dialogs(Path.Combine(Application.StartupPath, "layout.xls"))
+            picked.Button9.PerformClick()
+        End Using
+        Assert.Equal("キック 50m", Areas(picked)(2).st)
     End Sub
 
     <Fact>

@@ -120,6 +120,8 @@ Public Class PlanTests
                                                   panel.NumericUpDown12.Value = 45
                                                   panel.TextBox1.Text = sound
                                                   panel.TextBox2.Text = "x.wav"
+                                                  panel.TextBox7.Text = sound
+                                                  panel.TextBox8.Text = sound
                                                   Run(panel, "Button8_Click", Nothing, EventArgs.Empty)
                                                   panel.Button17.PerformClick()
                                               End Sub))
@@ -128,12 +130,18 @@ Public Class PlanTests
         Dim shown As frmMes = Nothing
         Using New Dialogs(New Action(Of Form)(Sub(window)
                                                   shown = window
+                                                  ' Browsing for the last two sounds is cancelled, and the panel closed without 保存.
+                                                  Using New Dialogs(DialogResult.Cancel, DialogResult.Cancel)
+                                                      shown.Button14.PerformClick()
+                                                      shown.Button16.PerformClick()
+                                                  End Using
                                                   shown.Button18.PerformClick()
                                               End Sub))
             Run(main, "コントロールパネルCToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal({12D, 45D}, {shown.NumericUpDown1.Value, shown.NumericUpDown12.Value})
         Assert.Equal({sound, ""}, {shown.TextBox1.Text, shown.TextBox2.Text})
+        Assert.Equal({sound, sound}, {GetSetting(regName, "file", "wav7"), GetSetting(regName, "file", "wav8")})
         Dim settings As DataTable = Form2.makemessTable
         Assert.Equal({sound, "12"}, {settings.Rows(0)("メッセージ"), settings.Rows(0)("タイミング").ToString})
         Assert.Equal("45", settings.Rows(10)("タイミング").ToString)
