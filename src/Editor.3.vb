@@ -35,7 +35,7 @@ Partial Public Class Editor
             x = startX - printFont.GetHeight(e.Graphics) * ajust + XoffSet
         End If
         y = startY
-        Do While (startY + limitBottom) > (y + printFont.GetHeight(e.Graphics)) _
+        Do While (startX + limitWidth) > (x + printFont.GetHeight(e.Graphics)) _
             AndAlso printingPosition < printingText.Length
             testLine = ""
             Do While True

@@ -22,6 +22,7 @@ Partial Public Class Editor
             ' Anything other than seven characters shows a message and prints nothing.
             If Not printingText.Length = 7 Then
                 MsgBox("指定の列が郵便番号ではありません" & vbCrLf & vbCrLf & "　エクセルデータを確認ください", , nicName)
+                f.Dispose()
                 Exit Sub
             End If
             For i As Short = 0 To 6
@@ -38,6 +39,7 @@ Partial Public Class Editor
                         x = x + 6.8
                 End Select
             Next
+            f.Dispose()
 
         Else
 
@@ -60,6 +62,7 @@ Partial Public Class Editor
                 e.Graphics.DrawRectangle(rectangleObj, drawX, startY, 6, 8)
 
             Next
+            rectangleObj.Dispose()
 
         End If
     End Sub
@@ -90,13 +93,14 @@ Partial Public Class Editor
 
         ' ra packs the corner radius and a four-digit corner mask. With more than four digits, the
         ' last four are the mask and the rest is the radius, e.g. 51010 gives radius 5 and mask
-        ' "1010".
+        ' "1010". A shorter ra is the radius alone, with all four corners rounded.
         If rectAngs(i).ra.ToString.Length > 4 Then
             'ArcAngsに４ケタ目以降の数字ある時。
             arcpoint = CInt(rectAngs(i).ra.ToString.Substring(0, rectAngs(i).ra.ToString.Length - 4))
             ArcAngs = rectAngs(i).ra.ToString.Substring(rectAngs(i).ra.ToString.Length - 4)
         Else
             arcpoint = rectAngs(i).ra
+            ArcAngs = "1111"
         End If
 
         If Not rectFlg Then
@@ -143,35 +147,36 @@ Partial Public Class Editor
                 ' rectFlg is off.
                 e.Graphics.DrawRectangle(rectangleObj2, startX, startY, limitWidth, limitBottom)
             End If
+            rectangleObj2.Dispose()
         Else
             '罫線処理
             If rectAngs(i).lw > 0 And rectFlg Then
-                If rectAngs(i).ra > 0 And limitWidth >= limitBottom Then
-                    'rectangle.ra が高さの半分よりおおきかったら
-                    If rectAngs(i).ra > limitBottom / 2 Then
-                        ' This branch writes the capped radius back into rectAngs(i), so later
-                        ' passes see the reduced value. Here ra is used whole as the radius and
-                        ' all four corners are drawn.
-                        rectAngs(i).ra = limitBottom / 2
+                If arcpoint > 0 And limitWidth >= limitBottom Then
+                    'arcpoint が高さの半分よりおおきかったら
+                    If arcpoint > limitBottom / 2 Then
+                        ' The radius and corner mask come from ra as above; the cap stays in
+                        ' arcpoint, so the stored ra keeps its value.
+                        arcpoint = limitBottom / 2
                     End If
 
-                    Dim ra As Single = rectAngs(i).ra
+                    Dim ra As Single = arcpoint
 
                     printoptimizeLine(rectangleObj, e, startX + ra, startY, startX + limitWidth - ra, startY)
                     printoptimizeLine(rectangleObj, e, startX + limitWidth, startY + ra, startX + limitWidth, startY + limitBottom - ra)
                     printoptimizeLine(rectangleObj, e, startX + ra, startY + limitBottom, startX + limitWidth - ra, startY + limitBottom)
                     printoptimizeLine(rectangleObj, e, startX, startY + ra, startX, startY + limitBottom - ra)
 
-                    e.Graphics.DrawArc(rectangleObj, startX, startY, ra * 2, ra * 2, 180, 90)
-                    e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY, ra * 2, ra * 2, 270, 90)
-                    e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY + limitBottom - ra * 2, ra * 2, ra * 2, 0, 90)
-                    e.Graphics.DrawArc(rectangleObj, startX, startY + limitBottom - ra * 2, ra * 2, ra * 2, 90, 90)
+                    If CDbl(ArcAngs.Substring(0, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX, startY, ra * 2, ra * 2, 180, 90)
+                    If CDbl(ArcAngs.Substring(1, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY, ra * 2, ra * 2, 270, 90)
+                    If CDbl(ArcAngs.Substring(2, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY + limitBottom - ra * 2, ra * 2, ra * 2, 0, 90)
+                    If CDbl(ArcAngs.Substring(3)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX, startY + limitBottom - ra * 2, ra * 2, ra * 2, 90, 90)
                 Else
 
                     printoptimizeRectangle(rectangleObj, i, e, startX, startY, limitWidth, limitBottom)
                 End If
             End If
         End If
+        rectangleObj.Dispose()
     End Sub
 #End Region
 

@@ -37,7 +37,7 @@ Partial Public Class Editor
     Private Sub areaEnter()
         Dim idx As Short
         Dim split As Boolean
-        Dim height As Single, leftpos As Single
+        Dim height As Single, leftpos As Single, radius As Single
         Dim wimg As Single, himg As Single, baseY As Single
         Dim ix As Short
         ' The minimum position is the stored margin plus the stored tuning, e.g. margin 5 and
@@ -99,6 +99,13 @@ Partial Public Class Editor
             MessageBox.Show("指定された用紙からあふれます", nicName)
             Exit Sub
         End If
+        ' A non-numeric radius exits here, before any entry is added or changed.
+        Try
+            radius = CSng(TextBox7.Text)
+        Catch ex As Exception
+            MessageBox.Show("角Rに正しい数値を入力ください" & vbCrLf, nicName)
+            Exit Sub
+        End Try
 
         ' The flag is cleared here, so the redraw below shows no area as selected.
         If rewriteFlg = True Then
@@ -120,14 +127,7 @@ Partial Public Class Editor
                 .tp = baseY : .le = leftpos
                 .wi = wimg : .he = himg
                 .lw = height : .lc = ComboBox2.SelectedIndex()
-                ' A non-numeric radius exits here. The position, size and line fields are already
-                ' stored by then, and a new entry has already been added.
-                Try
-                    .ra = CSng(TextBox7.Text)
-                Catch ex As Exception
-                    MessageBox.Show("角Rに正しい数値を入力ください" & vbCrLf, nicName)
-                    Exit Sub
-                End Try
+                .ra = radius
                 .lk = ComboBox5.Text : .st = TextBox5.Text
                 .fk = ComboBox3.Text : .fs = NumericUpDown1.Value : .fl = ComboBox4.Text
                 .sc = ComboBox1.SelectedIndex
@@ -141,9 +141,9 @@ Partial Public Class Editor
                 ElseIf RadioButton6.Checked Then
                     .gl = 1
                 ElseIf RadioButton3.Checked Then
-                    .gl = 2
-                ElseIf RadioButton4.Checked Then
                     .gl = 3
+                ElseIf RadioButton4.Checked Then
+                    .gl = 2
                 ElseIf RadioButton14.Checked Then
                     .gl = 4
                 End If
@@ -197,6 +197,7 @@ Partial Public Class Editor
                 .Image = New Bitmap(PictureBox1.Width, PictureBox1.Height)
                 objGraphics = System.Drawing.Graphics.FromImage(.Image)
             Catch ex As Exception
+                myPen.Dispose() : blackPen.Dispose() : redPen.Dispose() : font.Dispose()
                 Exit Sub
             End Try
             objGraphics.DrawRectangle(myPen, dispRaito.wm + rectAngs(0).le * dispRaito.ra, _
@@ -226,6 +227,7 @@ Partial Public Class Editor
                 End If
             Next
 
+            myPen.Dispose()
             blackPen.Dispose()
             redPen.Dispose()
             font.Dispose()
@@ -299,7 +301,12 @@ Partial Public Class Editor
                     Case 0
                         RadioButton6.Checked = False
                         RadioButton5.Checked = True
-                    Case Else
+                    Case 2
+                        RadioButton4.Checked = True
+                    Case 3
+                        RadioButton3.Checked = True
+                    Case 4
+                        RadioButton14.Checked = True
                 End Select
                 ' zi takes precedence over the gl choice made just above.
                 If rectAngs(currentIndex).zi = True Then

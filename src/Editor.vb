@@ -118,7 +118,7 @@ Partial Public Class Editor
         TextBox3.Text = "0"
         TextBox4.Text = "0"
         TextBox7.Text = "0"
-        TextBox6.Text = "0"
+        TextBox6.Text = "-1"
         TextBox8.Text = "0"
         TextBox12.Text = "0"
         TextBox9.Text = "0"
@@ -449,9 +449,8 @@ Partial Public Class Editor
                         zurasCount = -1
                     End If
                     printingPosition = 0
-                    ' The font is disposed only after a False pass. The font from a True pass is
-                    ' not disposed here.
-                    If zurasFlg = False Then actualFont.Dispose()
+                    ' Each pass builds its own font, so the one just used is disposed here.
+                    actualFont.Dispose()
                     shrinkCount += 1
                 Loop
                 If rectAngs(rectcount).zi = True Then
@@ -484,6 +483,7 @@ Partial Public Class Editor
                     e.Graphics.DrawLine(myPen, x + c, y + c, xp, yp)
                     e.Graphics.DrawLine(myPen, xp, yp, xl, yl)
                 End If
+                myPen.Dispose()
             End If
         Next
 
@@ -518,7 +518,8 @@ Partial Public Class Editor
     End Sub
     ''' <summary>
     ''' Returns -1 when the box text is not a "total" or "count" field. "total" sums column gr over
-    ''' all rows. "count" followed by a word counts the rows whose column gr equals that word.
+    ''' all rows. "count" followed by a word counts the rows whose column gr equals that word. A
+    ''' cell that cannot be added or compared gives -1 too, rather than the part counted before it.
     ''' </summary>
     Private Function calcFlg(ByVal i As Integer) As Integer
         Dim total As Integer = -1
@@ -543,7 +544,7 @@ Partial Public Class Editor
 
             End If
         Catch ex As Exception
-
+            total = -1
         End Try
         ' The start value of -1 is undone here. Summing 3 and 4 gives -1+7 = 6, returned as 7. A
         ' zero sum or zero count stays at -1, which the caller reads the same as a non-total

@@ -365,4 +365,56 @@ Public Class EditorTests
         End Using
         editor.Close()
     End Sub
+
+    <Fact>
+    Public Sub EntryTakesARadiusCorrectedAfterAMistakeAndTheFirstAreaIsPlainText()
+        Dim editor As Editor = NewLayout()
+        ' gr -1 marks an area that prints its own text, the first one entered as much as the next.
+        Assert.Equal({"-1", "-1"}, {Areas(editor)(1).gr, Areas(editor)(2).gr})
+        editor.TextBox7.Text = "5mm"
+        Assert.Equal({"角Rに正しい数値を入力ください" & vbCrLf}, Entered(editor, 200, 10, 50, 20))
+        Assert.Equal(3, Areas(editor).Length)
+        editor.TextBox7.Text = "5"
+        Assert.Empty(Entered(editor, 200, 10, 50, 20))
+        Assert.Equal(5.0F, Areas(editor)(3).ra)
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClickedMarkAreaShowsItsMarkAndKeepsIt()
+        Dim editor As Editor = NewLayout()
+        ' ◎マーク is gl 2, which prints the double circle.
+        editor.RadioButton4.Checked = True
+        Assert.Empty(Entered(editor, 200, 10, 20, 20))
+        Assert.Equal(2, Areas(editor)(3).gl)
+        Click(editor, 1)
+        Click(editor, 3)
+        Assert.True(editor.RadioButton4.Checked)
+        Assert.Empty(Entered(editor, 200, 10, 20, 20))
+        Assert.Equal(2, Areas(editor)(3).gl)
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RoundedFramesPreviewAndPrintKeepingTheirCornerMask()
+        Dim editor As Editor = NewLayout()
+        editor.TextBox11.Text = "0.5"
+        For Each radius As String In {"5", "51010"}
+            editor.TextBox7.Text = radius
+            Assert.Empty(Entered(editor, If(radius = "5", 150, 200), 10, 60, 20))
+        Next
+        ' The preview draws its page once as a draft, then again as printed.
+        Using New Dialogs(New Action(Of Form)(Sub(preview)
+                                                   Dim pages As PrintPreviewControl = CType(preview, PrintPreviewDialog).PrintPreviewControl
+                                                   Run(pages, "GeneratePreview")
+                                                   pages.InvalidatePreview()
+                                                   Run(pages, "GeneratePreview")
+                                                   Assert.NotEmpty(Inked(CType(Field(pages, "page_infos"), PreviewPageInfo()).Single))
+                                                   preview.Close()
+                                               End Sub))
+            Run(editor, "MenuItem7_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal({5.0F, 51010.0F}, {Areas(editor)(3).ra, Areas(editor)(4).ra})
+        editor.Close()
+    End Sub
 End Class
