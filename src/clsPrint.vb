@@ -78,11 +78,13 @@ Public Class clsPrint
         AddHandler prin.PrintPage, New System.Drawing.Printing.PrintPageEventHandler(AddressOf prin_PrintPage)
         rectFlg = False
         ' The counts are reset before loading, so values from a layout loaded earlier do not carry
-        ' over.
-        allCnt = -1
-        hederCnt = -1
-        textCnt = -1
-        footerCnt = -1
+        ' over. A layout kept for an empty name keeps its counts, as its af codes are already cut.
+        If dbfileName <> "" Or rectAngs Is Nothing Then
+            allCnt = -1
+            hederCnt = -1
+            textCnt = -1
+            footerCnt = -1
+        End If
         Dim extnsionName As String = Path.GetExtension(dbfileName)
         If dbfileName = "" Then
         ElseIf extnsionName = ".xls" Or extnsionName = ".xlsx" Then
@@ -109,6 +111,7 @@ Public Class clsPrint
                 pageCnt = 1
             ElseIf tableRow > hederCnt And tableRow <= hederCnt + footerCnt Then
                 pageCnt = 2
+                restCnt = tableRow - hederCnt
             Else
                 Dim cnt As Integer = 0
                 ' The loop ends at the first cnt whose header page plus cnt body pages holds more
@@ -545,13 +548,14 @@ Public Class clsPrint
         Dim cornerData As String
         ' A ra longer than four characters holds the radius in front and four corner flags at the
         ' end, in the order top-left, top-right, bottom-right, bottom-left. Example: 51010 gives
-        ' radius 5 with rounded top-left and bottom-right corners. cornerData is read whenever
-        ' round is above 0, so a rounded box needs these flags.
+        ' radius 5 with rounded top-left and bottom-right corners. A shorter ra is the radius
+        ' alone, with all four corners rounded.
         If rectAngs(i).ra.ToString.Length > 4 Then
             round = CInt(rectAngs(i).ra.ToString.Substring(0, rectAngs(i).ra.ToString.Length - 4))
             cornerData = rectAngs(i).ra.ToString.Substring(rectAngs(i).ra.ToString.Length - 4)
         Else
             round = rectAngs(i).ra
+            cornerData = "1111"
         End If
         ' While rectFlg is False, a box with no line width is outlined in purple as a guide; once
         ' rectFlg is True such boxes draw nothing.
@@ -586,21 +590,18 @@ Public Class clsPrint
             End If
         Else
             If rectAngs(i).lw > 0 And rectFlg Then
-                ' In this branch all four corners are rounded, and ra is used whole, corner flags
-                ' included.
-                If rectAngs(i).ra > 0 And limitWidth >= limitBottom Then
-                    ' The clamp is written back into rectAngs, so the stored ra stays changed for
-                    ' later pages and runs.
-                    If rectAngs(i).ra > limitBottom / 2 Then rectAngs(i).ra = limitBottom / 2
-                    Dim k As Single = rectAngs(i).ra
+                ' The radius and corners are those the preview draws.
+                If round > 0 And limitWidth >= limitBottom Then
+                    If round > limitBottom / 2 Then round = limitBottom / 2
+                    Dim k As Single = round
                     printoptimizeLine(drawPen, e, startX + k, startY, startX + limitWidth - k, startY)
                     printoptimizeLine(drawPen, e, startX + limitWidth, startY + k, startX + limitWidth, startY + limitBottom - k)
                     printoptimizeLine(drawPen, e, startX + k, startY + limitBottom, startX + limitWidth - k, startY + limitBottom)
                     printoptimizeLine(drawPen, e, startX, startY + k, startX, startY + limitBottom - k)
-                    e.Graphics.DrawArc(drawPen, startX, startY, k * 2, k * 2, 180, 90)
-                    e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY, k * 2, k * 2, 270, 90)
-                    e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY + limitBottom - (k * 2), k * 2, k * 2, 0, 90)
-                    e.Graphics.DrawArc(drawPen, startX, startY + limitBottom - (k * 2), k * 2, k * 2, 90, 90)
+                    If cornerData.Substring(0, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX, startY, k * 2, k * 2, 180, 90)
+                    If cornerData.Substring(1, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY, k * 2, k * 2, 270, 90)
+                    If cornerData.Substring(2, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY + limitBottom - (k * 2), k * 2, k * 2, 0, 90)
+                    If cornerData.Substring(3) = 1 Then e.Graphics.DrawArc(drawPen, startX, startY + limitBottom - (k * 2), k * 2, k * 2, 90, 90)
                 Else
                     printoptimizeRectangle(drawPen, i, e, startX, startY, limitWidth, limitBottom)
                 End If
@@ -960,6 +961,8 @@ Public Class clsPrint
                 End If
             Else
                 y = y + printFont.GetHeight(e.Graphics)
+                ' A box that does not chain aligns each of its lines itself.
+                again = 0
             End If
         End While
         again = 0
@@ -1102,6 +1105,7 @@ Public Class clsPrint
                 End If
             Else
                 x = x + printFont.GetHeight(e.Graphics)
+                xa = 0
             End If
 
         End While
@@ -1119,15 +1123,15 @@ Public Class clsPrint
         If rectAngs(i).st.Length < 4 Then Return countFlg
         ' A four-character st makes Substring(0, 5) throw, and the Catch turns that into -1.
         Try
-            ' countFlg starts at -1 and gets 1 added back at the end, so -1 means nothing was
-            ' found. Example: three matching cells give -1 + 3 + 1 = 3, and cells of 5 and 7 total
-            ' 12. A total that comes to 0, or a count with no match, returns -1. A cell that
-            ' cannot be added stops the sum there and keeps the rows before it.
+            ' countFlg stays -1 when st is neither a total nor a count, and starts at 0 for them.
+            ' Example: three matching cells give 3, and cells of 5 and 7 total 12. A total leaves
+            ' out empty and non-numeric cells, and a count leaves out empty cells.
             If rectAngs(i).rc And rectAngs(i).st.Substring(0, 5) = "total" Then
                 Dim col As Integer = rectAngs(i).gr
                 Dim row As Integer
+                countFlg = 0
                 For row = 0 To tableRow - 1
-                    countFlg += tabelDatum(row, col)
+                    If IsNumeric(tabelDatum(row, col)) Then countFlg += tabelDatum(row, col)
                 Next
             ElseIf rectAngs(i).rc And rectAngs(i).st.Substring(0, 5) = "count" Then
                 Dim col As Integer = rectAngs(i).gr
@@ -1135,17 +1139,15 @@ Public Class clsPrint
                 ' to "A".
                 Dim cntString As String = rectAngs(i).st.Substring(5)
                 Dim row As Integer
+                countFlg = 0
                 For row = 0 To tableRow - 1
-                    If tabelDatum(row, col) = cntString Then
+                    If Not IsDBNull(tabelDatum(row, col)) AndAlso tabelDatum(row, col) = cntString Then
                         countFlg += 1
                     End If
                 Next
             End If
         Catch ex As Exception
         End Try
-        If countFlg > -1 Then
-            countFlg += 1
-        End If
         Return countFlg
     End Function
 
@@ -1240,7 +1242,7 @@ Public Class clsPrint
                 cnt4 = Val(n(cnt2))
                 ' An empty first field ends reading.
                 If b64File.s_MidB(dataList, dataPos, cnt4) = "" Then
-                    ReDim Preserve rectAngs(cnt2 - 1)
+                    ReDim Preserve rectAngs(cnt - 1)
                     Exit For
                 Else
                     rectAngs(cnt).ix = CSng(b64File.s_MidB(dataList, dataPos, cnt4))
@@ -1404,7 +1406,8 @@ Public Class clsPrint
     End Sub
 
     ''' <summary>
-    ''' A .xlsx file is read through ACE 12, and a .xls file through Jet 4.0 with no header row.
+    ''' A .xlsx file is read through ACE 12 with a header row of field names, and a .xls file
+    ''' through Jet 4.0 with no header row.
     ''' </summary>
     Private Sub xlsOpen(ByVal getName As String)
         Using connection As New OleDb.OleDbConnection
@@ -1421,7 +1424,7 @@ Public Class clsPrint
                         connection.ConnectionString = _
                            "Provider=Microsoft.ACE.OLEDB.12.0;" & _
                            "Data Source=" & qfileName & ";" & _
-                           "Extended Properties=""Excel 12.0;HDR={YES/NO}"""             'フィールド名あり
+                           "Extended Properties=""Excel 12.0;HDR=YES"""                   'フィールド名あり
                     ElseIf extnsionName = ".xls" Then
                         connection.ConnectionString = _
                            "provider=Microsoft.jet.OLEDB.4.0;" & _
@@ -1502,7 +1505,7 @@ Public Class clsPrint
                             If Not IsDBNull(DT.Rows(i_r).Item(12)) Then
                                 rectAngs(i_r).fs = DT.Rows(i_r).Item(12)
                             Else
-                                rectAngs(i_r).fs = ""
+                                rectAngs(i_r).fs = 0
                             End If
                             If Not IsDBNull(DT.Rows(i_r).Item(13)) Then
                                 rectAngs(i_r).fl = DT.Rows(i_r).Item(13)

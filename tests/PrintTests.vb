@@ -153,4 +153,148 @@ Public Class PrintTests
         Assert.Equal({"2", "30"}, {sheet.TextBox7.Text, sheet.TextBox8.Text})
         sheet.Close()
     End Sub
+
+    <Fact>
+    Public Sub TwoPagesHoldTheHeaderRowsThenTheFooterRows()
+        tableRow = 15
+        ReDim tabelDatum(14, 0)
+        Dim shown As New List(Of String)
+        Using New Dialogs(DialogResult.OK, Preview(shown))
+            Call New clsPrint().Printload(HeaderBodyFooterLayout(), False)
+        End Using
+        Assert.Equal({"2 pages, 2 counted, 1 handler, print False"}, shown)
+    End Sub
+
+    ''' <summary>
+    ''' A layout of the sheet entry and the given areas, written as the Editor saves a .dat, with
+    ''' lengthsEnd after the list of field lengths. Each area is a 60 x 20 box of fixed text with
+    ''' the fields it names changed, such as "st=total".
+    ''' </summary>
+    Private Shared Function Layout(ByVal lengthsEnd As String, ByVal ParamArray areas()() As String) As String
+        Dim names() As String = "ix af tp le wi he lw lc ra lk st fk fs fl sc fc id iu ic vh nl zi gl ex gr co gc cg ci rc ft".Split
+        Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
+        Dim lengths As New List(Of String), data As New System.Text.StringBuilder
+        For ix As Integer = 0 To areas.Length
+            Dim values() As String = {ix, "a", 10, 10, 60, 20, 0, 0, 0, "solid", "", "DejaVu Sans", 9, "標準", 0, False,
+                                      False, False, False, False, False, False, 0, False, -1, False, 0, 0, 0, False, ""}
+            For Each change As String In If(ix = 0, {"wi=210", "he=297"}, areas(ix - 1))
+                values(Array.IndexOf(names, change.Split("="c)(0))) = change.Substring(change.IndexOf("=") + 1)
+            Next
+            lengths.AddRange(values.Select(Function(value) enc.GetByteCount(value).ToString))
+            data.Append(String.Concat(values))
+        Next
+        Dim file As String = Path.Combine(Path.GetTempPath, "layout-" & Guid.NewGuid.ToString & ".dat")
+        Call New clsBinary().binaryAcccess(False, String.Join(",", lengths) & lengthsEnd & ";" & data.ToString, file)
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' Previews layout and then prints it as the preview's Print button does, into a preview
+    ''' controller; returns the images of the preview's pages and of the printed ones, or the name
+    ''' of the error that stopped the print. Mono's preview shows its own message for an error.
+    ''' </summary>
+    Private Shared Function Printed(ByVal layout As String) As List(Of Object)
+        Dim pages As New List(Of Object)
+        Dim answer As New Action(Of Form)(
+            Sub(window)
+                If TypeOf window Is PrintPreviewDialog Then
+                    Dim control As Object = Field(window, "print_preview")
+                    Run(control, "GeneratePreview")
+                    pages.AddRange(CType(Field(control, "page_infos"), Drawing.Printing.PreviewPageInfo()).Select(Function(page) New Drawing.Bitmap(page.Image)))
+                    Try
+                        Dim printer As New Drawing.Printing.PreviewPrintController
+                        prin.PrintController = printer
+                        prin.Print()
+                        pages.AddRange(printer.GetPreviewPageInfo.Select(Function(page) New Drawing.Bitmap(page.Image)))
+                    Catch ex As Exception
+                        pages.Add(ex.GetType.Name)
+                    End Try
+                    CType(window, PrintPreviewDialog).Document = Nothing
+                End If
+                window.DialogResult = DialogResult.Cancel
+            End Sub)
+        Using New Dialogs(DialogResult.OK, answer, answer, answer)
+            Call New clsPrint().Printload(layout, False)
+        End Using
+        Return pages
+    End Function
+
+    <Fact>
+    Public Sub ALayoutWhoseLengthsEndInACommaPrintsItsAreas()
+        tableRow = 0
+        Assert.Equal(2, Printed(Layout(",", {"st=水泳"})).OfType(Of Drawing.Bitmap).Count)
+    End Sub
+
+    <Fact>
+    Public Sub RoundedBoxesPrintAsTheirPreviewShowsThem()
+        tableRow = 0
+        Dim pages As List(Of Object) = Printed(Layout("", {"lw=0.5", "ra=3"}, {"tp=40", "lw=0.5", "ra=51010"}))
+        Dim png = Function(page As Drawing.Image)
+                      Dim stream As New MemoryStream
+                      page.Save(stream, Drawing.Imaging.ImageFormat.Png)
+                      Return stream.ToArray
+                  End Function
+        Assert.Equal(2, pages.OfType(Of Drawing.Bitmap).Count)
+        Assert.Equal(png(pages(0)), png(pages(1)))
+    End Sub
+
+    <Fact>
+    Public Sub RightAlignedLinesEndAtTheBoxEdge()
+        tableRow = 0
+        Dim page As Drawing.Bitmap = Printed(Layout("", {"st=HHHH" & vbLf & "H", "id=True"}))(0)
+        ' The box spans pixels 39 to 276 across and 39 to 118 down; its guide line is purple.
+        Dim ends = From y In Enumerable.Range(40, 78) Select Enumerable.Range(40, 236).LastOrDefault(Function(x) page.GetPixel(x, y).R < 100)
+        Assert.InRange(ends.Where(Function(x) x > 0).Max - ends.Where(Function(x) x > 0).Min, 0, 2)
+    End Sub
+
+    <Fact>
+    Public Sub TotalsAndCountsPrintWhatTheRowsHold()
+        tableRow = 3
+        tabelDatum = New Object(,) {{50, "A"}, {DBNull.Value, DBNull.Value}, {100, "A"}}
+        ' Three areas read a row each, and the calculated area prints last, so its text is the one
+        ' left in printingText.
+        Dim reading() As String = {"ex=True", "gr=0", "co=True"}
+        Dim shown As New List(Of String)
+        Dim answer As New Action(Of Form)(Sub(window)
+                                              Run(Field(window, "print_preview"), "GeneratePreview")
+                                              shown.Add(Field(CType(Field(prin, "PrintPage"), [Delegate]).GetInvocationList(0).Target, "printingText"))
+                                              window.DialogResult = DialogResult.Cancel
+                                          End Sub)
+        For Each calc As String In {"total,gr=0", "countA,gr=1", "countC,gr=1"}
+            Using New Dialogs(DialogResult.OK, answer)
+                Call New clsPrint().Printload(Layout("", reading, reading, reading, ("rc=True,st=" & calc).Split(","c)), False)
+            End Using
+        Next
+        Assert.Equal({"150", "2", "0"}, shown)
+    End Sub
+
+    ''' <summary>
+    ''' A copy of layout.xlsx whose sheet entry leaves the font size cell empty.
+    ''' </summary>
+    Private Shared Function ExcelLayoutWithoutFontSize() As String
+        Dim file As String = Path.Combine(Path.GetTempPath, "layout-" & Guid.NewGuid.ToString & ".xlsx")
+        IO.File.Copy(Path.Combine(Application.StartupPath, "layout.xlsx"), file)
+        Dim zip As Reflection.Assembly = Reflection.Assembly.Load("System.IO.Compression, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
+        Using stream As New FileStream(file, FileMode.Open)
+            Dim archive As Object = Activator.CreateInstance(zip.GetType("System.IO.Compression.ZipArchive"), stream, [Enum].ToObject(zip.GetType("System.IO.Compression.ZipArchiveMode"), 2))
+            Using sheet As Stream = archive.GetEntry("xl/worksheets/sheet1.xml").Open()
+                Dim xml() As Byte = System.Text.Encoding.UTF8.GetBytes(New StreamReader(sheet).ReadToEnd.Replace("<c r=""M2""><v>0</v></c>", ""))
+                sheet.SetLength(0)
+                sheet.Write(xml, 0, xml.Length)
+            End Using
+            archive.Dispose()
+        End Using
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub ExcelLayoutWithAnEmptyFontSizePreviews()
+        tableRow = 1
+        ReDim tabelDatum(0, 0)
+        Dim shown As New List(Of String)
+        Using New Dialogs(DialogResult.OK, Preview(shown))
+            Call New clsPrint().Printload(ExcelLayoutWithoutFontSize(), False)
+        End Using
+        Assert.Equal({"1 pages, 1 counted, 1 handler, print False"}, shown)
+    End Sub
 End Class
