@@ -35,7 +35,11 @@ Partial Public Class Editor
             x = startX - printFont.GetHeight(e.Graphics) * ajust + XoffSet
         End If
         y = startY
-        Do While (startX + limitWidth) > (x + printFont.GetHeight(e.Graphics)) _
+        ' Xbrush is the left edge of the box the columns go into: this one, then each linked box. A
+        ' column must fit across it, and each edge allows ajust of a font height.
+        Xbrush = startX
+        Do While (Xbrush + limitWidth) > (x + printFont.GetHeight(e.Graphics)) _
+            AndAlso Xbrush < x + printFont.GetHeight(e.Graphics) * ajust * 2 _
             AndAlso printingPosition < printingText.Length
             testLine = ""
             Do While True
@@ -104,11 +108,12 @@ Partial Public Class Editor
                         x = Xbrush - printFont.GetHeight(e.Graphics) * ajust + XoffSet
                     End If
                 ElseIf brotherbox < 0 Then
-                    x += printFont.GetHeight(e.Graphics)
+                    x += If(rectAngs(-brotherbox).id, -1, 1) * printFont.GetHeight(e.Graphics)
                 End If
             Else
-                ' Each new column sits one line height further right.
-                x += printFont.GetHeight(e.Graphics)
+                ' Each new column sits one line height further right, or further left in a
+                ' right-aligned box.
+                x += If(rectAngs(i).id, -1, 1) * printFont.GetHeight(e.Graphics)
             End If
         Loop
         ' Ends the print job and rewinds printingPosition, so the next print starts from the

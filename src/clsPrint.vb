@@ -290,13 +290,13 @@ Public Class clsPrint
                             End If
                         ElseIf rectAngs(ix).rc Then
                             ' An st starting with "total", "count" or "rowto" goes through
-                            ' calcFlg; each of these needs at least five characters.
-                            If rectAngs(ix).rc And rectAngs(ix).st.Substring(0, 5) = "total" Then
+                            ' calcFlg; a shorter or other st prints nothing.
+                            If rectAngs(ix).rc And rectAngs(ix).st.StartsWith("total") Then
                                 printingText = calcFlg(ix)
                                 If rectAngs(ix).ft <> "" Then printingText = clsDtaOpe.convFormat(printingText, rectAngs(ix).ft)
-                            ElseIf rectAngs(ix).rc And rectAngs(ix).st.Substring(0, 5) = "count" Then
+                            ElseIf rectAngs(ix).rc And rectAngs(ix).st.StartsWith("count") Then
                                 printingText = calcFlg(ix)
-                            ElseIf rectAngs(ix).rc And rectAngs(ix).st.Substring(0, 5) = "rowto" Then
+                            ElseIf rectAngs(ix).rc And rectAngs(ix).st.StartsWith("rowto") Then
                                 printingText = calcFlg(ix)
                                 If rectAngs(ix).ft <> "" Then printingText = clsDtaOpe.convFormat(printingText, rectAngs(ix).ft)
                             End If
@@ -1038,8 +1038,13 @@ Public Class clsPrint
         End If
 
         y = startY
+        ' loosX is the left edge of the box the columns go into: box i, then each linked box. A
+        ' column must fit across it, and each edge allows norsize of a font height.
+        loosX = startX
 
-        While (startY + limitBottom) > y + printFont.GetHeight(e.Graphics) AndAlso printingPosition < printingText.Length
+        While (startY + limitBottom) > y + printFont.GetHeight(e.Graphics) AndAlso _
+                loosX + limitWidth > x + printFont.GetHeight(e.Graphics) AndAlso _
+                loosX < x + printFont.GetHeight(e.Graphics) * norsize * 2 AndAlso printingPosition < printingText.Length
             Dim print1 As String = ""
             Do While True
                 If printingPosition >= printingText.Length OrElse printingText(printingPosition) = vbLf Then
@@ -1101,10 +1106,11 @@ Public Class clsPrint
                         x = loosX - (printFont.GetHeight(e.Graphics) * norsize) + XoffSet
                     End If
                 ElseIf xa < 0 Then
-                    x = x + printFont.GetHeight(e.Graphics)
+                    x = x + If(rectAngs(-xa).id, -1, 1) * printFont.GetHeight(e.Graphics)
                 End If
             Else
-                x = x + printFont.GetHeight(e.Graphics)
+                ' A right-aligned box takes its further columns leftwards from its right edge.
+                x = x + If(rectAngs(i).id, -1, 1) * printFont.GetHeight(e.Graphics)
                 xa = 0
             End If
 

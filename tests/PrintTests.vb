@@ -220,9 +220,11 @@ Public Class PrintTests
     End Function
 
     <Fact>
-    Public Sub ALayoutWhoseLengthsEndInACommaPrintsItsAreas()
+    Public Sub ALayoutWhoseLengthsEndInACommaOrWithAShortSpecialTextPrints()
         tableRow = 0
         Assert.Equal(2, Printed(Layout(",", {"st=水泳"})).OfType(Of Drawing.Bitmap).Count)
+        ' A special area whose text is shorter than "total" prints too.
+        Assert.Equal(2, Printed(Layout("", {"rc=True", "st=no", "gr=1"})).OfType(Of Drawing.Bitmap).Count)
     End Sub
 
     <Fact>
