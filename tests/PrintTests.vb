@@ -74,31 +74,22 @@ Public Class PrintTests
     ''' 0 and moves to the next row, written as the Editor saves a .dat.
     ''' </summary>
     Private Shared Function HeaderBodyFooterLayout() As String
-        Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
-        Dim lengths As New List(Of String), data As New System.Text.StringBuilder
-        For ix As Integer = 0 To 50
-            Dim af As String = If(ix = 0, "", If(ix <= 10, "h", If(ix <= 30, "t", "f")))
-            If ix = 1 Or ix = 11 Or ix = 31 Then af &= If(ix = 1, "10", "20")
-            For Each value As String In {ix, af, 10 + (ix - 1) Mod 20 * 10, 10, 50, 8, 0, 0, 0, "solid", "", "MS UI Gothic", 9, "標準", 0,
-                                         False, False, False, False, False, False, False, 0, ix > 0, If(ix = 0, "", "0"), ix > 0, 0, 0, 0, False, ""}
-                lengths.Add(enc.GetByteCount(value).ToString)
-                data.Append(value)
-            Next
-        Next
-        Dim file As String = Path.Combine(Path.GetTempPath, "layout-" & Guid.NewGuid.ToString & ".dat")
-        Call New clsBinary().binaryAcccess(False, String.Join(",", lengths) & ";" & data.ToString, file)
-        Return file
+        Return Layout("", Enumerable.Range(1, 50).Select(Function(ix) {"af=" & If(ix <= 10, "h", If(ix <= 30, "t", "f")) & If(ix = 1, "10", If(ix = 11 Or ix = 31, "20", "")),
+                                                                "tp=" & (10 + (ix - 1) Mod 20 * 10), "wi=50", "he=8", "ex=True", "gr=0", "co=True"}).ToArray)
     End Function
 
     <Fact>
     Public Sub PagesCountAHeaderPageBodyPagesAndAFooterPageForTheRowsLeft()
-        tableRow = 55
-        ReDim tabelDatum(54, 0)
         Dim shown As New List(Of String)
-        Using New Dialogs(DialogResult.OK, Preview(shown))
-            Call New clsPrint().Printload(HeaderBodyFooterLayout(), False)
-        End Using
-        Assert.Equal({"4 pages, 4 counted, 1 handler, print False"}, shown)
+        ' 15 rows fit the header and footer rows: two pages, the second with the footer rows.
+        For Each rows As Integer In {55, 15}
+            tableRow = rows
+            ReDim tabelDatum(rows - 1, 0)
+            Using New Dialogs(DialogResult.OK, Preview(shown))
+                Call New clsPrint().Printload(HeaderBodyFooterLayout(), False)
+            End Using
+        Next
+        Assert.Equal({"4 pages, 4 counted, 1 handler, print False", "2 pages, 2 counted, 1 handler, print False"}, shown)
     End Sub
 
     <Fact>
@@ -106,10 +97,13 @@ Public Class PrintTests
         tableRow = 1
         ReDim tabelDatum(0, 0)
         Dim shown As New List(Of String)
-        Using New Dialogs(DialogResult.OK, Preview(shown))
-            Call New clsPrint().Printload(Path.Combine(Application.StartupPath, "layout.xlsx"), False)
-        End Using
-        Assert.Equal({"1 pages, 1 counted, 1 handler, print False"}, shown)
+        ' The second copy leaves the sheet entry's font size cell empty.
+        For Each file As String In {Path.Combine(Application.StartupPath, "layout.xlsx"), ExcelLayoutWithoutFontSize()}
+            Using New Dialogs(DialogResult.OK, Preview(shown))
+                Call New clsPrint().Printload(file, False)
+            End Using
+        Next
+        Assert.Equal({"1 pages, 1 counted, 1 handler, print False", "1 pages, 1 counted, 1 handler, print False"}, shown)
     End Sub
 
     <Fact>
@@ -152,17 +146,6 @@ Public Class PrintTests
         End Using
         Assert.Equal({"2", "30"}, {sheet.TextBox7.Text, sheet.TextBox8.Text})
         sheet.Close()
-    End Sub
-
-    <Fact>
-    Public Sub TwoPagesHoldTheHeaderRowsThenTheFooterRows()
-        tableRow = 15
-        ReDim tabelDatum(14, 0)
-        Dim shown As New List(Of String)
-        Using New Dialogs(DialogResult.OK, Preview(shown))
-            Call New clsPrint().Printload(HeaderBodyFooterLayout(), False)
-        End Using
-        Assert.Equal({"2 pages, 2 counted, 1 handler, print False"}, shown)
     End Sub
 
     ''' <summary>
@@ -288,15 +271,4 @@ Public Class PrintTests
         End Using
         Return file
     End Function
-
-    <Fact>
-    Public Sub ExcelLayoutWithAnEmptyFontSizePreviews()
-        tableRow = 1
-        ReDim tabelDatum(0, 0)
-        Dim shown As New List(Of String)
-        Using New Dialogs(DialogResult.OK, Preview(shown))
-            Call New clsPrint().Printload(ExcelLayoutWithoutFontSize(), False)
-        End Using
-        Assert.Equal({"1 pages, 1 counted, 1 handler, print False"}, shown)
-    End Sub
 End Class
