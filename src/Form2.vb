@@ -939,14 +939,14 @@ Public Class Form2
 
         Dim dataOp As New dataOperates
         Dim fName As String = Application.StartupPath & "\"
-        Dim actionName As String = dataOp.saveFile(arList, "無題", fName)
+        Dim saveName As String = dataOp.saveFile(arList, "無題", fName)
         ' saveFile gives an empty name when no file was chosen, and nothing is written then.
-        If actionName = "" Then
+        If saveName = "" Then
             MessageBox.Show("保存するファイル名を指定ください", "保存できません", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
-        dSet.WriteXml(actionName)
+        dSet.WriteXml(saveName)
 
     End Sub
 
