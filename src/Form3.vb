@@ -159,7 +159,7 @@ Public Class Form3
         Dim cols As ArrayList
         Dim types As ArrayList
         Dim converter As Integer
-        Dim string34 As String
+        Dim quote As String
         Dim dts As System.Data.DataTable
         Dim buff As String
         Dim buff2 As Object
@@ -208,7 +208,7 @@ Public Class Form3
         myAdpt.Fill(dts)
 
         converter = 34
-        string34 = Chr(converter)
+        quote = Chr(converter)
 
         cols = New ArrayList
         types = New ArrayList
@@ -234,9 +234,9 @@ Public Class Form3
                             End If
                         Case Else
                             If rowstr = "" Then
-                                rowstr += Chr(34) + dts.Rows(i1)(i2) + Chr(34)
+                                rowstr += ControlChars.Quote + dts.Rows(i1)(i2) + ControlChars.Quote
                             Else
-                                rowstr += ",""" + dts.Rows(i1)(i2) + Chr(34)
+                                rowstr += ",""" + dts.Rows(i1)(i2) + ControlChars.Quote
                             End If
                     End Select
                 End If
