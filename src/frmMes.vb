@@ -29,14 +29,14 @@ Public Class frmMes
             filterString = filterString & "|" & kind.Split("/")(0) & " (*." & kind.Split("/")(1) & ")|*." & kind.Split("/")(1)
         Next
 
-        Dim EXCELファイル選択ダイア As OpenFileDialog = New OpenFileDialog
-        EXCELファイル選択ダイア.Filter = filterString
-        EXCELファイル選択ダイア.FilterIndex = 1 'ここで指定したFilterが初期表示される
-        EXCELファイル選択ダイア.InitialDirectory = initFolder
-        EXCELファイル選択ダイア.RestoreDirectory = True 'これをしないと別のフォルダを見に行ったときに初期表示が移動先になってしまう
+        Dim ファイル選択ダイア As OpenFileDialog = New OpenFileDialog
+        ファイル選択ダイア.Filter = filterString
+        ファイル選択ダイア.FilterIndex = 1 'ここで指定したFilterが初期表示される
+        ファイル選択ダイア.InitialDirectory = initFolder
+        ファイル選択ダイア.RestoreDirectory = True 'これをしないと別のフォルダを見に行ったときに初期表示が移動先になってしまう
 
-        If EXCELファイル選択ダイア.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            Return EXCELファイル選択ダイア.FileName
+        If ファイル選択ダイア.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            Return ファイル選択ダイア.FileName
         End If
 
         ' Callers treat "" as "nothing chosen" and keep the current path.
