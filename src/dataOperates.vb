@@ -69,7 +69,7 @@ Public Class dataOperates
         ' Uses the same "label/extension" entry format as getfileName.
         strfilter = strarray(0) & " (*." & strarray(1) & ")|*." & strarray(1)
 
-        For icnt = 1 To CInt(fileKind.Count - 1)
+        For icnt = 1 To fileKind.Count - 1
             kindStr = CStr(fileKind(icnt))
             strarray = Nothing
             strarray = kindStr.Split("/")
@@ -518,7 +518,6 @@ Public Class dataOperates
     ''' <remarks></remarks>
     Friend Function setXmldata(ByVal schemaPath As String, ByVal xmlPath As String) As DataSet
         Dim objDataSet As DataSet = New DataSet
-        Dim resultSet As DataSet
         Dim dataTable1 As DataTable
 
         Try
@@ -531,9 +530,7 @@ Public Class dataOperates
         End Try
 
         ' Copy gives the caller a separate DataSet.
-        resultSet = objDataSet.Copy
-
-        Return resultSet
+        Return objDataSet.Copy
 
     End Function
 
@@ -546,7 +543,6 @@ Public Class dataOperates
     ''' <remarks></remarks>
     Friend Function getXmldata(ByVal schemaPath As String, ByVal xmlPath As String) As DataSet
         Dim objDataSet As DataSet = New DataSet
-        Dim resultSet As DataSet
         Dim dataTable1 As DataTable
 
         Try
@@ -562,9 +558,7 @@ Public Class dataOperates
             Exit Function
         End Try
 
-        resultSet = objDataSet.Copy
-
-        Return resultSet
+        Return objDataSet.Copy
 
     End Function
 
