@@ -95,7 +95,7 @@ Partial Class dataOperates
         Dim oleDbDataAdapter1 As OleDbDataAdapter
         Dim oleDbCommandBuilder1 As OleDbCommandBuilder
         Dim dataTable1 As DataTable
-        Dim colname As String
+        Dim typeName As String
 
         Try
             dbcon.ConnectionString = createCommand(databasePath)
@@ -126,10 +126,10 @@ Partial Class dataOperates
 
         For iloop = 0 To dataTable1.Columns.Count - 1
             columnName = dataTable1.Columns(iloop).Caption
-            colname = dataTable1.Columns(iloop).DataType.ToString
+            typeName = dataTable1.Columns(iloop).DataType.ToString
             ' Each entry reads like "ID:System.Int32". Connection or query failure returns
             ' Nothing.
-            schemalist.Add(columnName & ":" & colname)
+            schemalist.Add(columnName & ":" & typeName)
         Next
 
         getTableschema = schemalist
