@@ -545,7 +545,6 @@ Partial Public Class Editor
         Dim excelBks As Excel.Workbooks
         Dim excelBk As Excel.Workbook
         Dim start As Integer
-        Dim fileNa As String
         excelApp = New Excel.Application
         excelBks = excelApp.Workbooks
         excelBk = excelBks.Add
@@ -589,12 +588,11 @@ Partial Public Class Editor
             arrRec(intBack, 30) = rectAngs(intBack).ft
 
         Next
-        fileNa = fileName
         ' With alerts off, SaveAs overwrites an existing file without prompting. Alerts are
         ' switched back on straight afterwards.
         excelApp.DisplayAlerts = False
         excelWs.Range(excelWs.Cells(1, 1), excelWs.Cells(rectAngs.Length, 31)).Value = arrRec
-        excelWs.SaveAs(fileNa)
+        excelWs.SaveAs(fileName)
         excelApp.DisplayAlerts = True
 
         ' Each COM object is released separately, from the worksheet up to the application. The
