@@ -291,8 +291,7 @@ Partial Public Class Editor
         Dim FileDS As DataTable = New DataTable
         FileDA.Fill(FileDS)
 
-        Const csvIndex = 34
-        Dim gg As String = Chr(csvIndex)
+        Dim gg As String = ControlChars.Quote
         Dim cnames As New ArrayList
         Dim dtype As New ArrayList
         For x = 0 To FileDS.Columns.Count - 1
