@@ -4,7 +4,7 @@ Imports Microsoft.Office.Interop
 
 ''' <summary>
 ''' Declared partial; the SQL builders, the connection-string helper and the type maps live in the
-''' mdl files. Members show dialogs and message boxes, so they must run on the UI thread.
+''' dataOperates.SqlText and dataOperates.Database files. Members show dialogs and message boxes, so they must run on the UI thread.
 ''' </summary>
 Public Class dataOperates
 
