@@ -1227,11 +1227,11 @@ Public Class clsPrint
 
         ' The data starts with a comma list of field lengths up to the first ";", followed by the
         ' fields back to back. The data must contain ";", and its position must fit in a Short.
-        Dim swijplen As Short = stx.IndexOf(";")
+        Dim headerEnd As Short = stx.IndexOf(";")
 
-        Dim dataList As String = stx.Substring(swijplen + 1)
+        Dim dataList As String = stx.Substring(headerEnd + 1)
 
-        n = stx.Substring(0, swijplen).Split(",")
+        n = stx.Substring(0, headerEnd).Split(",")
 
         Dim cnt, cnt2, cnt3, cnt4, dataPos As Integer
         Dim path2 As String
