@@ -1234,7 +1234,7 @@ Public Class clsPrint
         n = stx.Substring(0, headerEnd).Split(",")
 
         Dim cnt, cnt2, cnt3, cnt4, dataPos As Integer
-        Dim path2 As String
+        Dim afText As String
         ' Each record has 31 fields in a fixed order: ix, af, tp, le, wi, he, lw, lc, ra, lk, st,
         ' fk, fs, fl, sc, fc, id, iu, ic, vh, nl, zi, gl, ex, gr, co, gc, cg, ci, rc, ft. cnt3 is
         ' the field number and cnt the record, and a new entry is added at each field 0.
@@ -1388,20 +1388,20 @@ Public Class clsPrint
         ' number shows a message, except on entry 0.
         For cnt3 = 0 To cnt - 1
             Try
-                path2 = rectAngs(cnt3).af
-                If path2.Length >= 2 Then
-                    If path2.Substring(0, 1) = "a" Then
-                        allCnt = path2.Substring(1)
-                    ElseIf path2.Substring(0, 1) = "h" Then
-                        hederCnt = path2.Substring(1)
-                    ElseIf path2.Substring(0, 1) = "t" Then
-                        textCnt = path2.Substring(1)
-                    ElseIf path2.Substring(0, 1) = "f" Then
-                        footerCnt = path2.Substring(1)
+                afText = rectAngs(cnt3).af
+                If afText.Length >= 2 Then
+                    If afText.Substring(0, 1) = "a" Then
+                        allCnt = afText.Substring(1)
+                    ElseIf afText.Substring(0, 1) = "h" Then
+                        hederCnt = afText.Substring(1)
+                    ElseIf afText.Substring(0, 1) = "t" Then
+                        textCnt = afText.Substring(1)
+                    ElseIf afText.Substring(0, 1) = "f" Then
+                        footerCnt = afText.Substring(1)
                     End If
-                    rectAngs(cnt3).af = path2.Substring(0, 1)
+                    rectAngs(cnt3).af = afText.Substring(0, 1)
                 Else
-                    rectAngs(cnt3).af = path2
+                    rectAngs(cnt3).af = afText
                 End If
             Catch ex As Exception
                 If cnt3 > 0 Then
@@ -1462,20 +1462,20 @@ Public Class clsPrint
                         Else
                             rectAngs(i_r).ix = DT.Rows(i_r).Item(0)
                             Try
-                                Dim k2_r As String = DT.Rows(i_r).Item(1)
-                                If k2_r.Length >= 2 Then
-                                    If k2_r.Substring(0, 1) = "a" Then
-                                        allCnt = k2_r.Substring(1)
-                                    ElseIf k2_r.Substring(0, 1) = "h" Then
-                                        hederCnt = k2_r.Substring(1)
-                                    ElseIf k2_r.Substring(0, 1) = "t" Then
-                                        textCnt = k2_r.Substring(1)
-                                    ElseIf k2_r.Substring(0, 1) = "f" Then
-                                        footerCnt = k2_r.Substring(1)
+                                Dim afText As String = DT.Rows(i_r).Item(1)
+                                If afText.Length >= 2 Then
+                                    If afText.Substring(0, 1) = "a" Then
+                                        allCnt = afText.Substring(1)
+                                    ElseIf afText.Substring(0, 1) = "h" Then
+                                        hederCnt = afText.Substring(1)
+                                    ElseIf afText.Substring(0, 1) = "t" Then
+                                        textCnt = afText.Substring(1)
+                                    ElseIf afText.Substring(0, 1) = "f" Then
+                                        footerCnt = afText.Substring(1)
                                     End If
-                                    rectAngs(i_r).af = k2_r.Substring(0, 1)
+                                    rectAngs(i_r).af = afText.Substring(0, 1)
                                 Else
-                                    rectAngs(i_r).af = k2_r
+                                    rectAngs(i_r).af = afText
                                 End If
                             Catch ex As Exception
                                 ' Row 0 is the sheet entry, so a failure there is silent. Later
