@@ -424,13 +424,13 @@ Public Class clsPrint
                         ' 45 degrees. Example: a height of 10 runs from (2, 2) to about (6.04, 9)
                         ' and then to (14.04, 1), relative to the box corner. The second stroke
                         ' can pass the box width.
-                        Dim l5 As Single = limitHeight * 0.2
-                        Dim l3 As Single = startX + l5 + ((limitHeight * 0.7) / Math.Tan(3.1415 / 3))
-                        Dim l4 As Single = startY + l5 + (limitHeight * 0.7)
-                        Dim l1 As Single = l3 + (limitHeight * 0.8)
-                        Dim l2 As Single = l4 - (limitHeight * 0.8)
-                        e.Graphics.DrawLine(drawPen, startX + l5, startY + l5, l3, l4)
-                        e.Graphics.DrawLine(drawPen, l3, l4, l1, l2)
+                        Dim inset As Single = limitHeight * 0.2
+                        Dim bottomX As Single = startX + inset + ((limitHeight * 0.7) / Math.Tan(3.1415 / 3))
+                        Dim bottomY As Single = startY + inset + (limitHeight * 0.7)
+                        Dim endX As Single = bottomX + (limitHeight * 0.8)
+                        Dim endY As Single = bottomY - (limitHeight * 0.8)
+                        e.Graphics.DrawLine(drawPen, startX + inset, startY + inset, bottomX, bottomY)
+                        e.Graphics.DrawLine(drawPen, bottomX, bottomY, endX, endY)
                     End If
                 End If
             Next
