@@ -648,7 +648,7 @@ Public Class clsPrint
     Private Sub printoptimizeLine(ByVal rectCol As Object, ByVal e As Object, ByVal firstX As Single, ByVal firstY As Single, ByVal secondX As Single, ByVal secondY As Single)
         Dim linePosition As ArrayList = New ArrayList
         Dim readCol As ArrayList = New ArrayList
-        Dim writeFlg As Boolean = False
+        Dim drawnFlg As Boolean = False
 
         If csvRow.Count = 0 Then
             e.Graphics.DrawLine(rectCol, firstX, firstY, secondX, secondY)
@@ -657,13 +657,13 @@ Public Class clsPrint
                 readCol = csvRow(i)
                 For j As Integer = 0 To 3
                     If readCol(0) = firstX And readCol(1) = firstY And readCol(2) = secondX And readCol(3) = secondY Then
-                        writeFlg = True
+                        drawnFlg = True
                         Exit For
                     End If
                 Next
-                If writeFlg Then Exit For
+                If drawnFlg Then Exit For
             Next
-            If writeFlg = False Then
+            If drawnFlg = False Then
                 e.Graphics.DrawLine(rectCol, firstX, firstY, secondX, secondY)
             End If
         End If
