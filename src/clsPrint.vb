@@ -1196,8 +1196,7 @@ Public Class clsPrint
         openFileDialog1.FileName() = fileName
         If openFileDialog1.ShowDialog() = DialogResult.OK Then
             Dim str As String = openFileDialog1.FileName()
-            Dim newData As String = Path.GetDirectoryName(str)
-            SaveSetting(regName, "read", "inputName", newData)
+            SaveSetting(regName, "read", "inputName", Path.GetDirectoryName(str))
             Return str
         End If
     End Function
