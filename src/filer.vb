@@ -34,14 +34,14 @@ Module filer
         Dim yomiSuji As String
         Dim katakanaWork As String = ""
         Dim strs As String
-        Dim singleLen As Integer
+        Dim charPos As Integer
         Dim intCode As Integer
         ' If no half-width katakana is present, the string is returned unchanged without building
         ' a copy.
         If myString Like "*[｡-ﾟ]*" Then    '半角カナが含まれる場合
-            For singleLen = 0 To myString.Length - 1
+            For charPos = 0 To myString.Length - 1
                 '1文字取り出す
-                strs = myString.Chars(singleLen)
+                strs = myString.Chars(charPos)
                 ' Asc gives the value in the system ANSI code page, so the 161–223 test selects
                 ' half-width katakana only when that code page is 932.
                 intCode = Asc(strs)
