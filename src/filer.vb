@@ -298,13 +298,13 @@ Module filer
 
     End Class
 
-    ''' <summary>
-    ''' Its signature matches both IndexFld methods, so either one can be passed to FolderName.
-    ''' </summary>
     Public Enum folderName
         desktop = 3
     End Enum
 
+    ''' <summary>
+    ''' Its signature matches both IndexFld methods, so either one can be passed to FolderName.
+    ''' </summary>
     Public Delegate Function FolderDelegate(ByVal c As Integer) As String
 
     ''' <summary>
