@@ -321,7 +321,7 @@ Partial Public Class Form14
                     cm += 1
                     For col = 0 To clm - 1
 
-                        tabelDatum(cm, col) = CType(datTabel.Rows.Item(iw).Item(col), Object)
+                        tabelDatum(cm, col) = datTabel.Rows.Item(iw).Item(col)
 
                     Next
                 ' The values of a deleted row cannot be read, so deleted rows are never copied.
@@ -330,14 +330,14 @@ Partial Public Class Form14
                     cm += 1
                     For col = 0 To clm - 1
 
-                        tabelDatum(cm, col) = CType(datTabel.Rows.Item(iw).Item(col), Object)
+                        tabelDatum(cm, col) = datTabel.Rows.Item(iw).Item(col)
 
                     Next
                 Case Else
                     cm += 1
                     For col = 0 To clm - 1
 
-                        tabelDatum(cm, col) = CType(datTabel.Rows.Item(iw).Item(col), Object)
+                        tabelDatum(cm, col) = datTabel.Rows.Item(iw).Item(col)
 
                     Next
             End Select
