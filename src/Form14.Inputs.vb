@@ -143,7 +143,7 @@ Partial Public Class Form14
         Try
             d = CType(TextBox2.Text, Date)
             Select Case getObjType(d)
-                Case 16
+                Case TypeCode.DateTime
                     Exit Sub
             End Select
 
@@ -267,7 +267,7 @@ Partial Public Class Form14
         Try
             d = CType(TextBox2.Text, Date)
             Select Case getObjType(d)
-                Case 16
+                Case TypeCode.DateTime
                     Exit Sub
             End Select
 

@@ -96,7 +96,7 @@ Partial Public Class Form14
 
             '行内の列数分処理する
             For i As Integer = 0 To reader.FieldCount - 1
-                Items = Items & reader.GetName(i).ToString & " " & reader.GetFieldType(i).ToString & " " & reader.GetDataTypeName(i).ToString & Chr(13) & Chr(10)
+                Items = Items & reader.GetName(i).ToString & " " & reader.GetFieldType(i).ToString & " " & reader.GetDataTypeName(i).ToString & vbCrLf
 
                 Item = reader.GetName(i).ToString
                 arrAllItems.Add(Item)
@@ -105,16 +105,16 @@ Partial Public Class Form14
                     arrAllItems.Add(9)
                     ' Each file line is index:name,code. For example, an integer first column
                     ' named ID gives 0:ID,9.
-                    tableItems = tableItems & i.ToString & ":" & Item & ",9" & Chr(13) & Chr(10)
+                    tableItems = tableItems & i.ToString & ":" & Item & ",9" & vbCrLf
                 ElseIf reader.GetDataTypeName(i).ToString = "DBTYPE_WVARCHAR" Then
                     arrAllItems.Add(2)
-                    tableItems = tableItems & i.ToString & ":" & Item & ",2" & Chr(13) & Chr(10)
+                    tableItems = tableItems & i.ToString & ":" & Item & ",2" & vbCrLf
                 ElseIf reader.GetDataTypeName(i).ToString = "DBTYPE_DATE" Then
                     arrAllItems.Add(16)
-                    tableItems = tableItems & i.ToString & ":" & Item & ",16" & Chr(13) & Chr(10)
+                    tableItems = tableItems & i.ToString & ":" & Item & ",16" & vbCrLf
                 ElseIf reader.GetDataTypeName(i).ToString = "DBTYPE_WLONGVARCHAR" Then
                     arrAllItems.Add(18)
-                    tableItems = tableItems & i.ToString & ":" & Item & ",18" & Chr(13) & Chr(10)
+                    tableItems = tableItems & i.ToString & ":" & Item & ",18" & vbCrLf
                 Else
                     arrAllItems.RemoveAt(arrAllItems.Count - 1)
                 End If
