@@ -16,35 +16,35 @@ Partial Public Class Form14
     ''' </summary>
     Private Sub printZip(writeFlg As Boolean, e As Object, ByRef x As Single, ByRef y As Single, startX As Single, startY As Single)
         '郵便番号関連の描画
-        Dim stringA As String
-        Dim stringB As System.Drawing.Font
+        Dim digit As String
+        Dim zipFont As System.Drawing.Font
         Dim zip As Int16
         Dim myPen As Pen
-        Dim setY As Single
+        Dim setX As Single
         Dim i As Int16
         ' With writeFlg False nothing is drawn, and x and y keep the caller's values.
         If writeFlg = False Then Exit Sub
         If rectFlg = True Then
             '大きさの異なる描画Item
-            stringB = New Font("ＭＳ Ｐゴシック", 20, FontStyle.Regular)
+            zipFont = New Font("ＭＳ Ｐゴシック", 20, FontStyle.Regular)
             ' x and y are reset before the length check, so a rejected code still leaves them at
             ' startX, startY.
             x = startX
             y = startY
-            stringA = ""
+            digit = ""
             ' Hyphens are removed first, so both "123-4567" and "1234567" pass the seven-character
             ' check.
             printingText = printingText.Replace("-", "")
             If printingText.Length <> 7 Then
                 MsgBox("指定の列が郵便番号ではありません" + vbCrLf + vbCrLf + "　エクセルデータを確認ください", , "nicName")
-                stringB.Dispose()
+                zipFont.Dispose()
                 Exit Sub
             End If
             ' The pen moves 7 after each of the first three digits and 6.8 after the rest. After
             ' the loop x = startX + 21 + 27.2 = startX + 48.2.
             For zip = 0 To 6
-                stringA = printingText.Substring(zip, 1)
-                e.Graphics.DrawString(stringA, stringB, Brushes.Black, x, y + 1)
+                digit = printingText.Substring(zip, 1)
+                e.Graphics.DrawString(digit, zipFont, Brushes.Black, x, y + 1)
                 Select Case zip
                     Case 0
                         x = x + 7
@@ -62,33 +62,33 @@ Partial Public Class Form14
                         x = x + 6.8
                 End Select
             Next
-            stringB.Dispose()
+            zipFont.Dispose()
         Else
-            ' setY holds the horizontal position of each box. The first box is drawn before the
+            ' setX holds the horizontal position of each box. The first box is drawn before the
             ' loop, so seven boxes result.
-            setY = startX
+            setX = startX
             myPen = New Pen(intIntocolor(10), 0.3)
-            e.Graphics.DrawRectangle(myPen, setY, startY, 6, 8)
+            e.Graphics.DrawRectangle(myPen, setX, startY, 6, 8)
             ' The box offsets from startX are 0, 7, 14, 21.5, 28.3, 35.1 and 41.9. The third gap
             ' is 7.5 here, while the digit gap is 7, so the two layouts are not identical.
             For i = 0 To 5
                 Select Case i
                     Case 0
-                        setY = setY + 7
+                        setX = setX + 7
                     Case 1
-                        setY = setY + 7
+                        setX = setX + 7
                     Case 2
-                        setY = setY + 7.5
+                        setX = setX + 7.5
                     Case 3
-                        setY = setY + 6.8
+                        setX = setX + 6.8
                     Case 4
-                        setY = setY + 6.8
+                        setX = setX + 6.8
                     Case 5
-                        setY = setY + 6.8
+                        setX = setX + 6.8
                     Case 6
-                        setY = setY + 6.8
+                        setX = setX + 6.8
                 End Select
-                e.Graphics.DrawRectangle(myPen, setY, startY, 6, 8)
+                e.Graphics.DrawRectangle(myPen, setX, startY, 6, 8)
             Next
             myPen.Dispose()
         End If
