@@ -139,10 +139,10 @@ Partial Public Class Form14
     ''' </summary>
     Private Function searchNewbox(currrentInd As Integer) As Integer
         'オリジナル配列検索関数
-        Dim downText As Integer
+        Dim startInd As Integer
         Dim upCount As Integer
         Dim downind As Integer
-        downText = currrentInd
+        startInd = currrentInd
         searchNewbox = 0
         If currrentInd = rectAngs.Length - 1 Then
             searchNewbox = currrentInd * -1
@@ -158,9 +158,9 @@ Partial Public Class Form14
                 Exit For
             End If
         Next
-        If searchNewbox = 0 And downText > 0 Then
+        If searchNewbox = 0 And startInd > 0 Then
             '最後にに行き着いた場合
-            searchNewbox = downText * -1
+            searchNewbox = startInd * -1
         End If
 
     End Function
@@ -180,8 +180,8 @@ Partial Public Class Form14
         Dim margin As Int16
         Dim midashi As Int16
         Dim bottomLine As Int16
-        Dim vy As Single
-        Dim yz As Single
+        Dim areaRatio As Single
+        Dim graphRatio As Single
 
         lrFlg = True
 
@@ -199,14 +199,14 @@ Partial Public Class Form14
                 margin = 5 + midashi
             End If
         End If
-        ' vy is the aspect ratio of the usable area. Example: pic 110 x 210 gives 100 / 200 = 0.5.
-        vy = (picHeight - bottomLine - margin) / (picWidth - bottomLine - margin)
+        ' areaRatio is the aspect ratio of the usable area. Example: pic 110 x 210 gives 100 / 200 = 0.5.
+        areaRatio = (picHeight - bottomLine - margin) / (picWidth - bottomLine - margin)
 
 
-        yz = graphHeight / graphWidth
+        graphRatio = graphHeight / graphWidth
         ' When the graph is relatively wider, the width is fitted. Example: graph 50 x 100 gives
         ' ra = 200 / 100 = 2, wm = 3 and hm = (110 - 100) / 2 - 2 = 3.
-        If yz <= vy Then
+        If graphRatio <= areaRatio Then
             calcGraphRaito.ra = (picWidth - bottomLine - margin) / graphWidth
             calcGraphRaito.wm = bottomLine
             calcGraphRaito.hm = (picHeight - (graphHeight * calcGraphRaito.ra)) / 2 - midashi
