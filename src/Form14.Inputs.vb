@@ -9,11 +9,11 @@ Partial Public Class Form14
     Private currentPage As Integer
     Private ppd As PrintPreviewDialog
 
-    Private Sub getDatabase(ByVal dataCommand As String, ByVal tableName As String, ByVal dbItems As ArrayList,
+    Private Sub getDatabase(ByVal connectionString As String, ByVal tableName As String, ByVal dbItems As ArrayList,
                              ByVal whereCondition As ArrayList, ByVal orderCondition As ArrayList,
                              ByVal fieldNames As ArrayList, ByVal dataKind As ArrayList)
 
-        Dim cn As New System.Data.OleDb.OleDbConnection(dataCommand)
+        Dim cn As New System.Data.OleDb.OleDbConnection(connectionString)
         Dim cm As System.Data.OleDb.OleDbCommand = cn.CreateCommand()
         Dim dr As System.Data.OleDb.OleDbDataReader
         ' Cleared first so a failed query leaves fildData as Nothing rather than earlier results.

@@ -42,9 +42,9 @@ Partial Public Class Form14
     ''' database when a row can be read, otherwise from the saved .fdk file. A failure to open the
     ''' connection is not caught here.
     ''' </summary>
-    Private Function readallKind1(ByVal dataCommand As String, ByVal tableName As String) As ArrayList
+    Private Function readallKind1(ByVal connectionString As String, ByVal tableName As String) As ArrayList
         Dim arrAllItems As New ArrayList
-        Dim conn As New OleDbConnection(dataCommand)
+        Dim conn As New OleDbConnection(connectionString)
         Dim query As String = "SELECT * FROM " & tableName
         Dim reader As OleDbDataReader
         Dim comm As OleDbCommand
@@ -58,16 +58,16 @@ Partial Public Class Form14
         Dim fileName As String = stRootName & tableName & ".fdk"
         ' Code page 932 is Shift_JIS. Reading and writing the layout file must use the same
         ' encoding.
-        Dim enc8 As Encoding = System.Text.Encoding.GetEncoding(932)
+        Dim sjisEnc As Encoding = System.Text.Encoding.GetEncoding(932)
         Try
             ' データベースから読み込む レコードは1行ではない
             reader = comm.ExecuteReader()
 
         Catch ex As Exception
             'データテーブル情報を得る
-            Dim tableText As String = System.IO.File.ReadAllText(fileName, enc8)
+            Dim tableText As String = System.IO.File.ReadAllText(fileName, sjisEnc)
             ' ファイルを配列に読み込む
-            Dim tableInfo() As String = System.IO.File.ReadAllLines(fileName, enc8)
+            Dim tableInfo() As String = System.IO.File.ReadAllLines(fileName, sjisEnc)
             ' Reading stops at the first empty line, so any lines after it are ignored.
             For Each tableLine As String In tableInfo
                 Dim tableIem() As String = Nothing
@@ -122,14 +122,14 @@ Partial Public Class Form14
             ' The file is written only when absent. Later schema changes never rewrite it.
             If Not System.IO.File.Exists(fileName) Then
                 'テキストファイルが存在しない場合
-                System.IO.File.WriteAllText(fileName, tableItems, enc8)
+                System.IO.File.WriteAllText(fileName, tableItems, sjisEnc)
             End If
             'テーブル情報はなし
         Else
             'データテーブル情報を得る
-            Dim tableText As String = System.IO.File.ReadAllText(fileName, enc8)
+            Dim tableText As String = System.IO.File.ReadAllText(fileName, sjisEnc)
             ' ファイルを配列に読み込む
-            Dim tableInfo() As String = System.IO.File.ReadAllLines(fileName, enc8)
+            Dim tableInfo() As String = System.IO.File.ReadAllLines(fileName, sjisEnc)
             For Each tableLine As String In tableInfo
                 Dim tableIem() As String = Nothing
                 If tableLine <> "" Then
@@ -214,15 +214,15 @@ Partial Public Class Form14
     ''' Pads to four characters, so 7 gives 0007. Longer input matches no branch and returns
     ''' Nothing.
     ''' </summary>
-    Private Function addZero(ByVal thirz As Object) As String
-        If thirz.ToString.Length = 1 Then
-            addZero = "000" & thirz.ToString
-        ElseIf thirz.ToString.Length = 2 Then
-            addZero = "00" & thirz.ToString
-        ElseIf thirz.ToString.Length = 3 Then
-            addZero = "0" & thirz.ToString
-        ElseIf thirz.ToString.Length = 4 Then
-            addZero = thirz.ToString
+    Private Function addZero(ByVal number As Object) As String
+        If number.ToString.Length = 1 Then
+            addZero = "000" & number.ToString
+        ElseIf number.ToString.Length = 2 Then
+            addZero = "00" & number.ToString
+        ElseIf number.ToString.Length = 3 Then
+            addZero = "0" & number.ToString
+        ElseIf number.ToString.Length = 4 Then
+            addZero = number.ToString
 
         End If
     End Function
