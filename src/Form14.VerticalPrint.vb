@@ -14,8 +14,8 @@ Partial Public Class Form14
         Dim drawBrush As Brush
         Dim boxIndex As Integer
         ' The left and top of the box the columns go into: box i, then each linked box.
-        Dim marginLeft As Single = startX
-        Dim marginTop As Single = startY
+        Dim boxLeft As Single = startX
+        Dim boxTop As Single = startY
 
         ' Returns True without drawing or consuming text.
         If writeFlg = False Then GoTo ExitSubJMP
@@ -37,11 +37,11 @@ Partial Public Class Form14
 
         y = startY
 
-        ' Each column must also fit across the box, between marginLeft and limitWidth to its right.
+        ' Each column must also fit across the box, between boxLeft and limitWidth to its right.
         ' A column shows adjustRate of a line height right of x, and each edge allows that much.
         Do While startY + limitBottom > y + printFont.GetHeight(e.Graphics) AndAlso _
-                marginLeft + limitWidth > x + printFont.GetHeight(e.Graphics) AndAlso _
-                marginLeft < x + printFont.GetHeight(e.Graphics) * adjustRate * 2 AndAlso _
+                boxLeft + limitWidth > x + printFont.GetHeight(e.Graphics) AndAlso _
+                boxLeft < x + printFont.GetHeight(e.Graphics) * adjustRate * 2 AndAlso _
                 printingPosition < printingText.Length 'rectangleの下部まで訳文が余れば繰り返し
 
             Dim currentString As String = ""
@@ -81,11 +81,11 @@ Partial Public Class Form14
             ' linked box searchNewbox gave.
             If boxIndex < 0 Then boxIndex *= -1
             If rectAngs(If(boxIndex = 0, i, boxIndex)).fc Then
-                y = marginTop + (limitBottom - stringSize) / 2.0F + YoffSet
+                y = boxTop + (limitBottom - stringSize) / 2.0F + YoffSet
             ElseIf rectAngs(If(boxIndex = 0, i, boxIndex)).iu Then
-                y = marginTop + (limitBottom - stringSize) + YoffSet
+                y = boxTop + (limitBottom - stringSize) + YoffSet
             Else
-                y = marginTop + YoffSet
+                y = boxTop + YoffSet
             End If
 
             ' With repeatEnd nonzero, text is consumed and positions advance, but nothing is
@@ -100,15 +100,15 @@ Partial Public Class Form14
                 boxIndex = searchNewbox(boxIndex)
 
                 If boxIndex > 0 Then
-                    marginLeft = rectAngs(boxIndex).le - marginX
-                    marginTop = rectAngs(boxIndex).tp - marginY
+                    boxLeft = rectAngs(boxIndex).le - marginX
+                    boxTop = rectAngs(boxIndex).tp - marginY
 
                     If rectAngs(boxIndex).id Then
-                        x = marginLeft + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
+                        x = boxLeft + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
                     ElseIf rectAngs(boxIndex).ic Then
-                        x = marginLeft + ((limitWidth - printFont.GetHeight(e.Graphics)) / 2) - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
+                        x = boxLeft + ((limitWidth - printFont.GetHeight(e.Graphics)) / 2) - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
                     Else
-                        x = marginLeft - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
+                        x = boxLeft - printFont.GetHeight(e.Graphics) * adjustRate + XoffSet
                     End If
 
                 ElseIf boxIndex < 0 Then
