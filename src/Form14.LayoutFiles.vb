@@ -241,7 +241,6 @@ Partial Public Class Form14
         Dim ofdlg As OpenFileDialog
         Dim idxCls As filer.IndexClass
         Dim aInd As Int16
-        Dim inputPass As String
         Dim intName As String
         Dim fString As String
 
@@ -273,15 +272,11 @@ Partial Public Class Form14
 
         'ダイアログの表示()
         If ofdlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            inputPass = ofdlg.FileName
-            intName = System.IO.Path.GetDirectoryName(inputPass)
-            SaveSetting(regName, "read", "inputName", intName)
+            SaveSetting(regName, "read", "inputName", System.IO.Path.GetDirectoryName(ofdlg.FileName))
         End If
         ' The name is returned whether or not OK was pressed. fileOpen treats an empty result as
         ' cancel.
-        fileName = ofdlg.FileName
-
-        openFile = fileName
+        openFile = ofdlg.FileName
     End Function
 
     Private Function FolderName(c As Integer, IndexMethod As filer.FolderDelegate) As String

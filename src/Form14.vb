@@ -325,8 +325,7 @@ Partial Public Class Form14
     End Function
     Private Function getObjType(dataType) As String
         ' Returns the TypeCode number as text, so an Integer gives "9".
-        dataType = System.Type.GetTypeCode(dataType.GetType)
-        getObjType = dataType
+        getObjType = System.Type.GetTypeCode(dataType.GetType)
     End Function
     Private Sub cmdtexts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The sender must be a TextBox, or DirectCast throws.
