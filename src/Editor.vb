@@ -65,13 +65,12 @@ Partial Public Class Editor
         Dim w As Short
         Dim h As Single
         Dim rr As Boolean
-        Const TRUE0 As Boolean = True
         Select Case marginFlg
-            Case 0
+            Case False
                 wmk = 0
                 hmk = 0
                 w = 0
-            Case TRUE0
+            Case True
                 wmk = 2
                 hmk = 5 - wmk
                 w = 5 + wmk
