@@ -258,10 +258,10 @@ Partial Public Class Editor
         If getfontTiming = False Then Return
         Dim fontListString As String = GetSetting(regName, "system", "font", "")
         If fontListString = "" Then
-            SaveSetting(regName, "system", "font", CStr(ComboBox3.Text))
+            SaveSetting(regName, "system", "font", ComboBox3.Text)
         Else
             Dim fonlist() As String = Split(fontListString, ":")
-            Dim t As String = CStr(ComboBox3.Text)
+            Dim t As String = ComboBox3.Text
             Dim findts As Boolean = False
             For i As Short = 0 To fonlist.Length - 1
                 If fonlist(i) <> ComboBox3.Text Then
