@@ -525,18 +525,18 @@ Partial Public Class Editor
         If rectAngs(i).st.Length < 4 Then Return total
         Try
             If rectAngs(i).st.Substring(0, 5) = "total" Then
-                Dim columCount As Integer
-                columCount = CInt(rectAngs(i).gr)
-                For total_ As Integer = 0 To tableRow - 1
-                    total += tabelDatum(total_, columCount)
+                Dim colum As Integer
+                colum = CInt(rectAngs(i).gr)
+                For row As Integer = 0 To tableRow - 1
+                    total += tabelDatum(row, colum)
                 Next
             ElseIf rectAngs(i).st.Substring(0, 5) = "count" Then
                 Dim colum As Integer
                 Dim searchWord As String
                 colum = CInt(rectAngs(i).gr)
                 searchWord = rectAngs(i).st.Substring(5)
-                For total_ As Integer = 0 To tableRow - 1
-                    If tabelDatum(total_, colum) = searchWord Then
+                For row As Integer = 0 To tableRow - 1
+                    If tabelDatum(row, colum) = searchWord Then
                         total = total + 1
                     End If
                 Next
