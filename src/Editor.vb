@@ -397,8 +397,8 @@ Partial Public Class Editor
                 zurasFlg = False
                 Dim zurasCount As Integer
                 zurasCount = 0
-                Dim pointSize As Integer
-                Dim pointSize2 As Integer
+                Dim currentPosX As Integer
+                Dim currentPosY As Integer
                 Dim actualFont As System.Drawing.Font
                 Dim lettarSpace As Integer = 1
                 Dim shrinkCount As Integer = 0
@@ -423,7 +423,7 @@ Partial Public Class Editor
                     End Select
                     If rectAngs(rectcount).zi = False And rectAngs(rectcount).gl = 0 Then
                         If virtcalFlg = False Then
-                            zurasFlg = hrizonWrite(rr, rectcount, e, actualFont, x, y, fra, sa, pointSize, pointSize2, marginX, marginY, rectWidth, bottomPoint, zurasCount)
+                            zurasFlg = hrizonWrite(rr, rectcount, e, actualFont, x, y, fra, sa, currentPosX, currentPosY, marginX, marginY, rectWidth, bottomPoint, zurasCount)
                             If zurasFlg = False Then
                                 zurasCount += 1
                             ElseIf zurasCount > 0 And zurasFlg = True Then
@@ -432,7 +432,7 @@ Partial Public Class Editor
                                 zurasCount = -1
                             End If
                         ElseIf virtcalFlg = True Then
-                            zurasFlg = verticWrite(rr, rectcount, e, actualFont, x, y, fra, sa, pointSize, pointSize2, marginX, marginY, rectWidth, rectHeight, zurasCount)
+                            zurasFlg = verticWrite(rr, rectcount, e, actualFont, x, y, fra, sa, currentPosX, currentPosY, marginX, marginY, rectWidth, rectHeight, zurasCount)
                             If zurasFlg = False Then
                                 zurasCount += 1
                             ElseIf zurasCount > 0 And zurasFlg = True Then
@@ -453,7 +453,7 @@ Partial Public Class Editor
                     shrinkCount += 1
                 Loop
                 If rectAngs(rectcount).zi = True Then
-                    printZip(rr, e, pointSize, pointSize2, x, y)
+                    printZip(rr, e, currentPosX, currentPosY, x, y)
                 End If
                 printDraw(rr, rectcount, e, x, y, rectWidth, rectHeight)
                 Dim myPen As New Pen(intIntocolor(rectAngs(rectcount).sc), 0.3)
