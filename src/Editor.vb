@@ -407,9 +407,7 @@ Partial Public Class Editor
                 ' True after a retry resets zurasCount to 0 and runs one more pass. A True while
                 ' zurasCount is 0 ends the loop.
                 Do While zurasCount >= 0
-                    Dim styleName As String
-                    styleName = rectAngs(rectcount).fl
-                    Select Case styleName
+                    Select Case rectAngs(rectcount).fl
                         Case "標準"
                             actualFont = New System.Drawing.Font(rectAngs(rectcount).fk, rectAngs(rectcount).fs - (lettarSpace * shrinkCount), System.Drawing.FontStyle.Regular)
                         Case "斜体"
@@ -594,8 +592,7 @@ Partial Public Class Editor
         For i As Integer = 0 To rectAngs.Length - 1
             If rectAngs(currrentInd).gc < 0 And rectAngs(currrentInd).gc = rectAngs(i).gc And (rectAngs(currrentInd).cg + 1) = rectAngs(i).cg Then
 
-                retInd = i
-                Return retInd
+                Return i
             End If
         Next i
 
