@@ -69,7 +69,7 @@ Partial Public Class Editor
     End Sub
     Private Function hrizonWrite(ByVal writeFlg As Boolean, ByVal i As Integer, ByVal e As Object, ByVal printFont As Font, ByVal startX As Single, ByVal startY As Single, ByVal XoffSet As Single, ByVal YoffSet As Single, ByRef x As Single, ByRef y As Single, ByVal marginX As Single, ByVal marginY As Single, ByVal limitWidth As Single, ByVal marginBottom As Single, ByVal repeatEnd As Integer) As Boolean
 
-        Dim printstring As String, printWidth As Single, newWidth As Single
+        Dim printstring As String, printWidth As Single, ajust As Single
 
         Dim drawBrush As Brush
         Dim j As Integer
@@ -118,7 +118,7 @@ Partial Public Class Editor
             ' Registry value, default 0, that shifts centred text left by that many average
             ' character widths. For example, 60 wide over 6 characters with a value of 0.5 moves
             ' it 5 left.
-            newWidth = GetSetting(regName, "ajust", "h", 0)
+            ajust = GetSetting(regName, "ajust", "h", 0)
             printWidth = e.Graphics.MeasureString(printstring, printFont).Width
             drawBrush = intIntobrush(rectAngs(i).sc)
 
@@ -130,7 +130,7 @@ Partial Public Class Editor
                 If rectAngs(i).id Then
                     x = startX + (limitWidth - printWidth) + XoffSet
                 ElseIf rectAngs(i).ic Then
-                    x = startX + ((limitWidth - printWidth) / 2) - (printWidth / printstring.Length * newWidth) + XoffSet
+                    x = startX + ((limitWidth - printWidth) / 2) - (printWidth / printstring.Length * ajust) + XoffSet
                 Else
                     x = startX + XoffSet
                 End If
@@ -159,7 +159,7 @@ Partial Public Class Editor
                     If rectAngs(j).id Then
                         x = defX + (limitWidth - printWidth) + XoffSet
                     ElseIf rectAngs(j).ic Then
-                        x = defX + ((limitWidth - printWidth) / 2) - (printWidth / printstring.Length * newWidth) + XoffSet
+                        x = defX + ((limitWidth - printWidth) / 2) - (printWidth / printstring.Length * ajust) + XoffSet
                     Else
                         x = defX + XoffSet
                     End If
