@@ -187,7 +187,7 @@ Partial Public Class Editor
     Private Sub imageWrite(ByVal writeFlg As Boolean, ByVal grText As String, ByVal i As Integer, ByVal e As Object, ByVal startX As Single, ByVal startY As Single, ByVal limitWidth As Single, ByVal limitBottom As Single)
 
         Dim reNum As Integer, ex As Exception, graphInfo As graphicInfo, grpe As dispSubstance
-        Dim fileName As String, x As Integer, y As Integer
+        Dim fileName As String, he As Integer, wi As Integer
 
         If Not writeFlg Then Return
 
@@ -204,25 +204,25 @@ Partial Public Class Editor
 
             limitWidth = rectAngs(i).wi
             limitBottom = rectAngs(i).he
-            y = PictureBox2.Width
-            x = PictureBox2.Height
-            ' Keeps the image's aspect ratio inside the box; y holds the width and x the height.
+            wi = PictureBox2.Width
+            he = PictureBox2.Height
+            ' Keeps the image's aspect ratio inside the box.
             ' For example, a box 100 wide and 50 high with a 200 by 200 image gives 50 by 50.
             If rectAngs(i).he / rectAngs(i).wi = graphInfo.he / graphInfo.wi Then
-                y = limitWidth
-                x = limitBottom
+                wi = limitWidth
+                he = limitBottom
             ElseIf rectAngs(i).he / rectAngs(i).wi < graphInfo.he / graphInfo.wi Then
-                y = limitBottom / (graphInfo.he / graphInfo.wi)
-                x = limitBottom
+                wi = limitBottom / (graphInfo.he / graphInfo.wi)
+                he = limitBottom
             Else
-                y = limitWidth
-                x = limitWidth / (graphInfo.wi / graphInfo.he)
+                wi = limitWidth
+                he = limitWidth / (graphInfo.wi / graphInfo.he)
             End If
 
-            PictureBox2.Width = y
-            PictureBox2.Height = x
+            PictureBox2.Width = wi
+            PictureBox2.Height = he
             getGraphic(fileName)
-            e.Graphics.DrawImage(PictureBox2.Image, startX, startY, y, x)
+            e.Graphics.DrawImage(PictureBox2.Image, startX, startY, wi, he)
         End If
 
     End Sub
