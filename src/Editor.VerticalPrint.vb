@@ -19,7 +19,6 @@ Partial Public Class Editor
         drawFormat.FormatFlags = StringFormatFlags.DirectionVertical
         ' ajust defaults to 0.15, so a 20-unit line height shifts each column 3 units left.
         Dim ajust As Single = CSng(GetSetting(regName, "ajust", "v", 0.15))
-        Dim length As Object
         Dim width As Single
         Dim testLine As String
         Dim buf As System.Drawing.Brush
@@ -51,7 +50,6 @@ Partial Public Class Editor
                     Exit Do
                 End If
                 testLine &= printingText(printingPosition)
-                length = e.Graphics.MeasureString(testLine, printFont).Width
                 ' Width without drawFormat is the run's length along the box height once drawn
                 ' vertically.
                 If e.Graphics.MeasureString(testLine, printFont).Width > limitBottom Then
