@@ -23,8 +23,8 @@ Partial Public Class Editor
         Dim testLine As String
         Dim buf As System.Drawing.Brush
         Dim brotherbox As Integer
-        Dim Xbrush As Single
-        Dim Ybrush As Single
+        Dim boxLeft As Single
+        Dim boxTop As Single
         If rectAngs(i).id = True Then
             ' Example: limitWidth 100 and line height 20 give x = startX + 80 - 3 + XoffSet.
             x = startX + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * ajust + XoffSet
@@ -34,11 +34,11 @@ Partial Public Class Editor
             x = startX - printFont.GetHeight(e.Graphics) * ajust + XoffSet
         End If
         y = startY
-        ' Xbrush is the left edge of the box the columns go into: this one, then each linked box. A
+        ' boxLeft is the left edge of the box the columns go into: this one, then each linked box. A
         ' column must fit across it, and each edge allows ajust of a font height.
-        Xbrush = startX
-        Do While (Xbrush + limitWidth) > (x + printFont.GetHeight(e.Graphics)) _
-            AndAlso Xbrush < x + printFont.GetHeight(e.Graphics) * ajust * 2 _
+        boxLeft = startX
+        Do While (boxLeft + limitWidth) > (x + printFont.GetHeight(e.Graphics)) _
+            AndAlso boxLeft < x + printFont.GetHeight(e.Graphics) * ajust * 2 _
             AndAlso printingPosition < printingText.Length
             testLine = ""
             Do While True
@@ -88,22 +88,22 @@ Partial Public Class Editor
             If rectAngs(brotherbox).cg > 0 Then
                 brotherbox = searchNewbox(brotherbox)
                 If brotherbox > 0 Then
-                    Xbrush = rectAngs(brotherbox).le - marginX
-                    Ybrush = rectAngs(brotherbox).tp - marginY
+                    boxLeft = rectAngs(brotherbox).le - marginX
+                    boxTop = rectAngs(brotherbox).tp - marginY
 
                     If rectAngs(brotherbox).fc = True Then
-                        y = Ybrush + ((limitBottom - width) / 2) + YoffSet
+                        y = boxTop + ((limitBottom - width) / 2) + YoffSet
                     ElseIf rectAngs(brotherbox).iu = True Then
-                        y = Ybrush + (limitBottom - width) + YoffSet
+                        y = boxTop + (limitBottom - width) + YoffSet
                     Else
-                        y = Ybrush + YoffSet
+                        y = boxTop + YoffSet
                     End If
                     If rectAngs(brotherbox).id = True Then
-                        x = Xbrush + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * ajust + XoffSet
+                        x = boxLeft + (limitWidth - printFont.GetHeight(e.Graphics)) - printFont.GetHeight(e.Graphics) * ajust + XoffSet
                     ElseIf rectAngs(brotherbox).ic = True Then
-                        x = Xbrush + ((limitWidth - printFont.GetHeight(e.Graphics)) / 2) - printFont.GetHeight(e.Graphics) * ajust + XoffSet
+                        x = boxLeft + ((limitWidth - printFont.GetHeight(e.Graphics)) / 2) - printFont.GetHeight(e.Graphics) * ajust + XoffSet
                     Else
-                        x = Xbrush - printFont.GetHeight(e.Graphics) * ajust + XoffSet
+                        x = boxLeft - printFont.GetHeight(e.Graphics) * ajust + XoffSet
                     End If
                 ElseIf brotherbox < 0 Then
                     x += If(rectAngs(-brotherbox).id, -1, 1) * printFont.GetHeight(e.Graphics)
