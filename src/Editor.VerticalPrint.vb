@@ -21,7 +21,7 @@ Partial Public Class Editor
         Dim ajust As Single = CSng(GetSetting(regName, "ajust", "v", 0.15))
         Dim width As Single
         Dim testLine As String
-        Dim buf As System.Drawing.Brush
+        Dim drawBrush As System.Drawing.Brush
         Dim brotherbox As Integer
         Dim boxLeft As Single
         Dim boxTop As Single
@@ -65,7 +65,7 @@ Partial Public Class Editor
                 printingPosition += 1
             Loop
             width = e.Graphics.MeasureString(testLine, printFont).Width
-            buf = intIntobrush(rectAngs(i).sc)
+            drawBrush = intIntobrush(rectAngs(i).sc)
             ' Once a linked box is in use, y comes from that box's settings. The current box's
             ' alignment applies only while brotherbox is 0.
             If brotherbox > 0 Then
@@ -82,7 +82,7 @@ Partial Public Class Editor
             End If
             ' With repeatEnd non-zero, the text is still consumed but nothing is drawn.
             If repeatEnd = 0 Then
-                e.Graphics.DrawString(testLine, printFont, buf, x, y, drawFormat)
+                e.Graphics.DrawString(testLine, printFont, drawBrush, x, y, drawFormat)
             End If
             If brotherbox = 0 Then brotherbox = i
             If rectAngs(brotherbox).cg > 0 Then
