@@ -37,7 +37,7 @@ Partial Public Class Editor
     Private Sub areaEnter()
         Dim idx As Short
         Dim split As Boolean
-        Dim height As Single, leftpos As Single, radius As Single
+        Dim lineWidth As Single, leftpos As Single, radius As Single
         Dim wimg As Single, himg As Single, baseY As Single
         Dim ix As Short
         ' The minimum position is the stored margin plus the stored tuning, e.g. margin 5 and
@@ -80,7 +80,7 @@ Partial Public Class Editor
         leftpos = CSng(TextBox2.Text)
         wimg = CSng(TextBox4.Text)
         himg = CSng(TextBox3.Text)
-        height = CSng(TextBox11.Text)
+        lineWidth = CSng(TextBox11.Text)
 
         ' An area with exactly the same top, left, height and width as an existing one is refused,
         ' unless an area is being edited.
@@ -126,7 +126,7 @@ Partial Public Class Editor
                 .af = ComboBox6.Text
                 .tp = baseY : .le = leftpos
                 .wi = wimg : .he = himg
-                .lw = height : .lc = ComboBox2.SelectedIndex()
+                .lw = lineWidth : .lc = ComboBox2.SelectedIndex()
                 .ra = radius
                 .lk = ComboBox5.Text : .st = TextBox5.Text
                 .fk = ComboBox3.Text : .fs = NumericUpDown1.Value : .fl = ComboBox4.Text
