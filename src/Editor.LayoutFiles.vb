@@ -175,12 +175,12 @@ Partial Public Class Editor
         Dim rec As Short
         ' Clearing first makes the Is Nothing branch create slot 0 for the first rectangle.
         Erase rectAngs
-        Dim appay As Integer  'end of the master text-sheet
+        Dim headerEnd As Integer  'end of the master text-sheet
         ' The first ";" ends the header. A file with no ";" gives -1 here, and Substring(0, -1)
         ' then throws.
-        appay = res.IndexOf(";")
-        Dim detail As String = res.Substring(appay + 1)
-        Dim header As String = res.Substring(0, appay)
+        headerEnd = res.IndexOf(";")
+        Dim detail As String = res.Substring(headerEnd + 1)
+        Dim header As String = res.Substring(0, headerEnd)
 
         Dim str() As String = header.Split(",")
         ' str holds one length per field. c counts fields 0 to 30 within the current rectangle,
