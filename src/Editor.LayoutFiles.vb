@@ -357,13 +357,13 @@ breakPoint:
         Dim row, column As Integer
         If strConnection Is Nothing Then Exit Sub
         ' This needs rectAngs(0) to exist. The extension of its gr value selects the provider.
-        Dim stPath As String = System.IO.Path.GetExtension(rectAngs(0).gr)
+        Dim extension As String = System.IO.Path.GetExtension(rectAngs(0).gr)
 
         ' .mdb and .mde use Jet 4.0, and .accdb uses ACE 12.0. Any other extension leaves
         ' strConnection unset.
-        If stPath = ".mde" Or stPath = ".mdb" Then
+        If extension = ".mde" Or extension = ".mdb" Then
             strConnection = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & rectAngs(0).gr
-        ElseIf stPath = ".accdb" Then
+        ElseIf extension = ".accdb" Then
             strConnection = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & rectAngs(0).gr
         End If
         CommandText = "Q_日記帳"
