@@ -103,78 +103,47 @@ Partial Public Class Editor
             ArcAngs = "1111"
         End If
 
-        If Not rectFlg Then
+        '罫線処理
+        If rectAngs(i).lw > 0 Then
 
-            Dim rectangleObj2 = New Pen(intIntocolor(10), 0.3)
+            ' Corners are rounded only when the frame is at least as wide as it is tall. The
+            ' radius is capped at half the height, e.g. height 10 with radius 8 draws radius
+            ' 5.
+            If arcpoint > 0 And limitWidth >= limitBottom Then
+                'arcpoint が高さの半分よりおおきかったら
+                If arcpoint > limitBottom / 2 Then
+                    arcpoint = limitBottom / 2
+                End If
 
-            '罫線処理
-            If rectAngs(i).lw > 0 Then
+                printoptimizeLine(rectangleObj, e, startX + arcpoint, startY, startX + limitWidth - arcpoint, startY)
+                printoptimizeLine(rectangleObj, e, startX + limitWidth, startY + arcpoint, startX + limitWidth, startY + limitBottom - arcpoint)
+                printoptimizeLine(rectangleObj, e, startX + arcpoint, startY + limitBottom, startX + limitWidth - arcpoint, startY + limitBottom)
+                printoptimizeLine(rectangleObj, e, startX, startY + arcpoint, startX, startY + limitBottom - arcpoint)
 
-                ' Corners are rounded only when the frame is at least as wide as it is tall. The
-                ' radius is capped at half the height, e.g. height 10 with radius 8 draws radius
-                ' 5.
-                If arcpoint > 0 And limitWidth >= limitBottom Then
-                    'arcpoint が高さの半分よりおおきかったら
-                    If arcpoint > limitBottom / 2 Then
-                        arcpoint = limitBottom / 2
-                    End If
-
-                    printoptimizeLine(rectangleObj, e, startX + arcpoint, startY, startX + limitWidth - arcpoint, startY)
-                    printoptimizeLine(rectangleObj, e, startX + limitWidth, startY + arcpoint, startX + limitWidth, startY + limitBottom - arcpoint)
-                    printoptimizeLine(rectangleObj, e, startX + arcpoint, startY + limitBottom, startX + limitWidth - arcpoint, startY + limitBottom)
-                    printoptimizeLine(rectangleObj, e, startX, startY + arcpoint, startX, startY + limitBottom - arcpoint)
-
-                    ' Mask digits run top-left (arc from 180°), top-right (270°), bottom-right
-                    ' (0°), bottom-left (90°). A "1" draws that corner's arc; the straight sides
-                    ' are always shortened by the radius.
-                    If CDbl(ArcAngs.Substring(0, 1)) = 1 Then
-                        e.Graphics.DrawArc(rectangleObj, startX, startY, arcpoint * 2, arcpoint * 2, 180, 90)
-                    End If
-                    If CDbl(ArcAngs.Substring(1, 1)) = 1 Then
-                        e.Graphics.DrawArc(rectangleObj, startX + limitWidth - arcpoint * 2, startY, arcpoint * 2, arcpoint * 2, 270, 90)
-                    End If
-                    If CDbl(ArcAngs.Substring(2, 1)) = 1 Then
-                        e.Graphics.DrawArc(rectangleObj, startX + limitWidth - arcpoint * 2, startY + limitBottom - arcpoint * 2, arcpoint * 2, arcpoint * 2, 0, 90)
-                    End If
-                    If CDbl(ArcAngs.Substring(3)) = 1 Then
-                        e.Graphics.DrawArc(rectangleObj, startX, startY + limitBottom - arcpoint * 2, arcpoint * 2, arcpoint * 2, 90, 90)
-                    End If
-                Else
-                    printoptimizeRectangle(rectangleObj, i, e, startX, startY, limitWidth, limitBottom)
+                ' Mask digits run top-left (arc from 180°), top-right (270°), bottom-right
+                ' (0°), bottom-left (90°). A "1" draws that corner's arc; the straight sides
+                ' are always shortened by the radius.
+                If CDbl(ArcAngs.Substring(0, 1)) = 1 Then
+                    e.Graphics.DrawArc(rectangleObj, startX, startY, arcpoint * 2, arcpoint * 2, 180, 90)
+                End If
+                If CDbl(ArcAngs.Substring(1, 1)) = 1 Then
+                    e.Graphics.DrawArc(rectangleObj, startX + limitWidth - arcpoint * 2, startY, arcpoint * 2, arcpoint * 2, 270, 90)
+                End If
+                If CDbl(ArcAngs.Substring(2, 1)) = 1 Then
+                    e.Graphics.DrawArc(rectangleObj, startX + limitWidth - arcpoint * 2, startY + limitBottom - arcpoint * 2, arcpoint * 2, arcpoint * 2, 0, 90)
+                End If
+                If CDbl(ArcAngs.Substring(3)) = 1 Then
+                    e.Graphics.DrawArc(rectangleObj, startX, startY + limitBottom - arcpoint * 2, arcpoint * 2, arcpoint * 2, 90, 90)
                 End If
             Else
-                ' A zero line width is drawn only as a thin purple guide outline, and only when
-                ' rectFlg is off.
-                e.Graphics.DrawRectangle(rectangleObj2, startX, startY, limitWidth, limitBottom)
+                printoptimizeRectangle(rectangleObj, i, e, startX, startY, limitWidth, limitBottom)
             End If
+        ElseIf Not rectFlg Then
+            ' A zero line width is drawn only as a thin purple guide outline, and only when
+            ' rectFlg is off.
+            Dim rectangleObj2 = New Pen(intIntocolor(10), 0.3)
+            e.Graphics.DrawRectangle(rectangleObj2, startX, startY, limitWidth, limitBottom)
             rectangleObj2.Dispose()
-        Else
-            '罫線処理
-            If rectAngs(i).lw > 0 And rectFlg Then
-                If arcpoint > 0 And limitWidth >= limitBottom Then
-                    'arcpoint が高さの半分よりおおきかったら
-                    If arcpoint > limitBottom / 2 Then
-                        ' The radius and corner mask come from ra as above; the cap stays in
-                        ' arcpoint, so the stored ra keeps its value.
-                        arcpoint = limitBottom / 2
-                    End If
-
-                    Dim ra As Single = arcpoint
-
-                    printoptimizeLine(rectangleObj, e, startX + ra, startY, startX + limitWidth - ra, startY)
-                    printoptimizeLine(rectangleObj, e, startX + limitWidth, startY + ra, startX + limitWidth, startY + limitBottom - ra)
-                    printoptimizeLine(rectangleObj, e, startX + ra, startY + limitBottom, startX + limitWidth - ra, startY + limitBottom)
-                    printoptimizeLine(rectangleObj, e, startX, startY + ra, startX, startY + limitBottom - ra)
-
-                    If CDbl(ArcAngs.Substring(0, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX, startY, ra * 2, ra * 2, 180, 90)
-                    If CDbl(ArcAngs.Substring(1, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY, ra * 2, ra * 2, 270, 90)
-                    If CDbl(ArcAngs.Substring(2, 1)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX + limitWidth - ra * 2, startY + limitBottom - ra * 2, ra * 2, ra * 2, 0, 90)
-                    If CDbl(ArcAngs.Substring(3)) = 1 Then e.Graphics.DrawArc(rectangleObj, startX, startY + limitBottom - ra * 2, ra * 2, ra * 2, 90, 90)
-                Else
-
-                    printoptimizeRectangle(rectangleObj, i, e, startX, startY, limitWidth, limitBottom)
-                End If
-            End If
         End If
         rectangleObj.Dispose()
     End Sub

@@ -559,53 +559,33 @@ Public Class clsPrint
         End If
         ' While rectFlg is False, a box with no line width is outlined in purple as a guide; once
         ' rectFlg is True such boxes draw nothing.
-        If rectFlg = False Then                                             '下描画
-            Dim paperColor As New Pen(intIntocolor(10), 0.3)
-            If rectAngs(i).lw > 0 Then
-                ' Rounding applies only when the box is at least as wide as it is tall, and the
-                ' radius is capped at half the height. Other boxes are drawn square.
-                If round > 0 And limitWidth >= limitBottom Then
-                    If round > limitBottom / 2 Then round = limitBottom / 2
-                    printoptimizeLine(drawPen, e, startX + round, startY, startX + limitWidth - round, startY)
-                    printoptimizeLine(drawPen, e, startX + limitWidth, startY + round, startX + limitWidth, startY + limitBottom - round)
-                    printoptimizeLine(drawPen, e, startX + round, startY + limitBottom, startX + limitWidth - round, startY + limitBottom)
-                    printoptimizeLine(drawPen, e, startX, startY + round, startX, startY + limitBottom - round)
-                    If cornerData.Substring(0, 1) = 1 Then
-                        e.Graphics.DrawArc(drawPen, startX, startY, round * 2, round * 2, 180, 90)
-                    End If
-                    If cornerData.Substring(1, 1) = 1 Then
-                        e.Graphics.DrawArc(drawPen, startX + limitWidth - round * 2, startY, round * 2, round * 2, 270, 90)
-                    End If
-                    If cornerData.Substring(2, 1) = 1 Then
-                        e.Graphics.DrawArc(drawPen, startX + limitWidth - round * 2, startY + limitBottom - round * 2, round * 2, round * 2, 0, 90)
-                    End If
-                    If cornerData.Substring(3) = 1 Then
-                        e.Graphics.DrawArc(drawPen, startX, startY + limitBottom - round * 2, round * 2, round * 2, 90, 90)
-                    End If
-                Else
-                    printoptimizeRectangle(drawPen, i, e, startX, startY, limitWidth, limitBottom)
+        If rectAngs(i).lw > 0 Then
+            ' Rounding applies only when the box is at least as wide as it is tall, and the
+            ' radius is capped at half the height. Other boxes are drawn square.
+            If round > 0 And limitWidth >= limitBottom Then
+                If round > limitBottom / 2 Then round = limitBottom / 2
+                printoptimizeLine(drawPen, e, startX + round, startY, startX + limitWidth - round, startY)
+                printoptimizeLine(drawPen, e, startX + limitWidth, startY + round, startX + limitWidth, startY + limitBottom - round)
+                printoptimizeLine(drawPen, e, startX + round, startY + limitBottom, startX + limitWidth - round, startY + limitBottom)
+                printoptimizeLine(drawPen, e, startX, startY + round, startX, startY + limitBottom - round)
+                If cornerData.Substring(0, 1) = 1 Then
+                    e.Graphics.DrawArc(drawPen, startX, startY, round * 2, round * 2, 180, 90)
+                End If
+                If cornerData.Substring(1, 1) = 1 Then
+                    e.Graphics.DrawArc(drawPen, startX + limitWidth - round * 2, startY, round * 2, round * 2, 270, 90)
+                End If
+                If cornerData.Substring(2, 1) = 1 Then
+                    e.Graphics.DrawArc(drawPen, startX + limitWidth - round * 2, startY + limitBottom - round * 2, round * 2, round * 2, 0, 90)
+                End If
+                If cornerData.Substring(3) = 1 Then
+                    e.Graphics.DrawArc(drawPen, startX, startY + limitBottom - round * 2, round * 2, round * 2, 90, 90)
                 End If
             Else
-                e.Graphics.DrawRectangle(paperColor, startX, startY, limitWidth, limitBottom)
+                printoptimizeRectangle(drawPen, i, e, startX, startY, limitWidth, limitBottom)
             End If
-        Else
-            If rectAngs(i).lw > 0 And rectFlg Then
-                ' The radius and corners are those the preview draws.
-                If round > 0 And limitWidth >= limitBottom Then
-                    If round > limitBottom / 2 Then round = limitBottom / 2
-                    Dim k As Single = round
-                    printoptimizeLine(drawPen, e, startX + k, startY, startX + limitWidth - k, startY)
-                    printoptimizeLine(drawPen, e, startX + limitWidth, startY + k, startX + limitWidth, startY + limitBottom - k)
-                    printoptimizeLine(drawPen, e, startX + k, startY + limitBottom, startX + limitWidth - k, startY + limitBottom)
-                    printoptimizeLine(drawPen, e, startX, startY + k, startX, startY + limitBottom - k)
-                    If cornerData.Substring(0, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX, startY, k * 2, k * 2, 180, 90)
-                    If cornerData.Substring(1, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY, k * 2, k * 2, 270, 90)
-                    If cornerData.Substring(2, 1) = 1 Then e.Graphics.DrawArc(drawPen, startX + limitWidth - (k * 2), startY + limitBottom - (k * 2), k * 2, k * 2, 0, 90)
-                    If cornerData.Substring(3) = 1 Then e.Graphics.DrawArc(drawPen, startX, startY + limitBottom - (k * 2), k * 2, k * 2, 90, 90)
-                Else
-                    printoptimizeRectangle(drawPen, i, e, startX, startY, limitWidth, limitBottom)
-                End If
-            End If
+        ElseIf rectFlg = False Then                                             '下描画
+            Dim paperColor As New Pen(intIntocolor(10), 0.3)
+            e.Graphics.DrawRectangle(paperColor, startX, startY, limitWidth, limitBottom)
         End If
 
     End Sub
